@@ -1,0 +1,57 @@
+Partial Class FrmMain
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents Timer_CurLoopDatPol As System.Windows.Forms.Timer
+    Friend WithEvents btn_2nd_next As System.Windows.Forms.Button
+    Friend WithEvents btn_2nd_previous As System.Windows.Forms.Button
+    Friend WithEvents ChartFFT As System.Windows.Forms.DataVisualization.Charting.Chart
+    Friend WithEvents Btn_Hakei_Sokutei As System.Windows.Forms.Button
+    Friend WithEvents btn_FullView As System.Windows.Forms.Button
+    Friend WithEvents Lbl_estmated_thrast As System.Windows.Forms.Label
+    Friend WithEvents Grp_debug_current As System.Windows.Forms.GroupBox
+    Friend WithEvents txtbx_ause_m1_D6 As System.Windows.Forms.TextBox
+    Friend WithEvents txtbx_ause_m1_D5 As System.Windows.Forms.TextBox
+    Friend WithEvents txtbx_ause_m1_D4 As System.Windows.Forms.TextBox
+    Friend WithEvents txtbx_ause_m1_D3 As System.Windows.Forms.TextBox
+    Friend WithEvents txtbx_ause_m1_D2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents NumericUpDown1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Txtbx_Cur_inte_gain2 As System.Windows.Forms.TextBox
+    Friend WithEvents Txtbx_Cur_prop_gain2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents Label49 As System.Windows.Forms.Label
+    Friend WithEvents NumUD_StepComCur As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents Label53 As System.Windows.Forms.Label
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Friend WithEvents Label56 As System.Windows.Forms.Label
+    Friend WithEvents Label57 As System.Windows.Forms.Label
+    Friend WithEvents txtbx_ause_m4_D4 As System.Windows.Forms.TextBox
+    Friend WithEvents txtbx_ause_m4_D3 As System.Windows.Forms.TextBox
+    Friend WithEvents txtbx_ause_m4_D2 As System.Windows.Forms.TextBox
+    Friend WithEvents chkbx_cmt_visible2 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents Label58 As System.Windows.Forms.Label
+    Friend WithEvents txtbx_ause_m1_D7 As System.Windows.Forms.TextBox
+    Friend WithEvents Btn_Decide As System.Windows.Forms.Button
+    Friend WithEvents Panel_IniPara As System.Windows.Forms.Panel
+    Friend WithEvents Panel_ScaleComutation As System.Windows.Forms.Panel
+    Friend WithEvents Panel_Tuuning_config As System.Windows.Forms.Panel
+    Friend WithEvents Btn_AutoDirRun As System.Windows.Forms.Button
+    Friend WithEvents Timer_Dir As System.Windows.Forms.Timer
+    Friend WithEvents Btn_AutoDirStop As System.Windows.Forms.CheckBox
+End Class
