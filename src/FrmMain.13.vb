@@ -225,6 +225,26 @@ Partial Public Class FrmMain
         WAITWAVEFORM
     End Enum
 
+    Private Enum CmdCode As Integer
+        AccessPCU2 = CmdA5.ALM_CURR_ALARM_READ
+        AccessPCU3_All = CmdA5.NOP_AMP_CODE_READ
+        AccessPCU5_Serial = CmdA5.NOP_AMP_SERIAL_READ
+        LockUp = CmdA5.INI_TOKEN_GET_RELEASE
+        User_Save = CmdA5.PAR_USR_EEP_WRITE
+        User_GetParameters = CmdA5.PAR_USR_8TH_READ
+        User_SetParameters = CmdA5.PAR_USR_8TH_WRITE
+    End Enum
+
+    Private Enum AxisDifinition As Byte
+        X = 0
+    End Enum
+
+    Private Enum CarrierIndex As Integer
+        LOW = 0
+        MID
+        HIGH
+    End Enum
+
     Private Enum CurAutoSetMode As Integer
         NONE = 0
         DetectVoltage

@@ -67,7 +67,7 @@ Partial Public Class FrmMain
     ''' <summary>
     ''' True when any bit of mask is set in ComError. mask is passed ByRef but not changed.
     ''' </summary>
-    Function COM_Err(ByVal ComError As Byte, ByRef mask As Byte) As Boolean
+    Function COM_Err(ByVal ComError As Byte, Optional ByRef mask As Byte = &HFF) As Boolean
         If (ComError And mask) Then
             COM_Err = True
         Else
@@ -150,7 +150,7 @@ Partial Public Class FrmMain
         Dim wdval(0) As Double
         For n = 0 To 1                          '列n
             'グラフ可用計算
-            For r = 0.0 To wdLoad.GetNum - 1
+            For r As Integer = 0 To wdLoad.GetNum - 1
                 ReDim Preserve wdtime(r)
                 ReDim Preserve wdval(r)
 

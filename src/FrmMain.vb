@@ -16,12 +16,11 @@ Partial Public Class FrmMain
     Declare Function UTY_BtoS Lib "fft.dll" (ByVal a As Byte, ByVal B As Byte) As Short
     Declare Function UTY_BtoL Lib "fft.dll" (ByVal a As Byte, ByVal B As Byte, ByVal c As Byte, ByVal D As Byte) As Integer
     Declare Function FFT_Ping Lib "fft.dll" (ByVal i As Short) As Short
-    Declare Function UTY_LtoB Lib "fft.dll" (ByVal L As Integer, ByRef a As Byte, ByRef B As Byte, ByRef c As Byte, ByRef D As Byte) As Short
     ''' <summary>
     ''' ByRef String lets text come back through V and R. Under ANSI marshaling, characters outside
     ''' the system code page are lost.
     ''' </summary>
-    Declare Function FFT_Version Lib "fft.dll" (ByRef V As String, ByRef R As String) As Integer
+    Declare Function FFT_Version Lib "fft.dll" (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByRef V As String, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByRef R As String) As Integer
     Declare Function FFT_BunRi Lib "fft.dll" (ByRef inputbuf As Double, ByRef outputbuf As Double, ByRef RcvDat As Short, ByVal input_AMP As Double, ByVal input_OFS As Double, ByVal N As Integer) As Integer
     Declare Function FFT_EnZan Lib "fft.dll" (ByRef x As Double, ByRef Y As Double, ByRef Src As Double, ByVal N As Integer) As Integer
     Declare Function FFT_ShinPuku Lib "fft.dll" (ByRef P As Double, ByRef IX As Double, ByRef IY As Double, ByRef OX As Double, ByRef OY As Double, ByVal W As Integer, ByVal N As Integer) As Integer
@@ -172,6 +171,9 @@ Partial Public Class FrmMain
     Private Const ErrorNo02_DetectCommunicationUSB As Long = &H2       '//0x00000002
     Private Const ErrorNo03_MeasureStartError As Long = &H4            '//0x00000004
     Private Const ErrorNo04_LmtOverThrustCommand As Long = &H8         '//0x00000008
+    Private Const ErrorNo01_DrvAccess As Long = &H1
+    Private Const ErrorNo03_RSP_Err As Long = &H4
+    Private Const ErrorNo04_Cul_small As Long = &H8
     Private Const ErrorNo05_ERR_NOT_SRV_READY As Long = &H10           '//0x00000010
     Private Const ErrorNo06_ERR_OTHER_SRV_ON As Long = &H20            ' //0x00000020
     Private Const ErrorNo07_ERR_485 As Long = &H40                 ' //0x00000040
@@ -183,7 +185,6 @@ Partial Public Class FrmMain
     Private Const ErrorNo13_Initialization_Failed As Long = &H1000     '//0x00001000 追加 初期化失敗
     Private Const ErrorNo14_Abnormal_Termination As Long = &H2000      '//0x00002000 追加 中止または異常終了
     Private Const ErrorNo15_DataDont_Accord As Long = &H4000           '//0x00004000 自動調整失敗 追記 3番目
-    Private Const ErrorNo16_Abnormal_response As Long = &H8000         '//0x00008000
     ''' <summary>
     ''' The bits run up to &amp;H20000 (ErrorNo18, bit 17). A new code must take the next unused
     ''' bit, &amp;H40000, or two failures combined with Or can no longer be told apart.

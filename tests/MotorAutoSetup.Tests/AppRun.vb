@@ -1,0 +1,109 @@
+Imports System.Reflection
+Imports System.Threading
+
+''' <summary>
+''' Runs the program's own start (My.MyApplication) on a thread of its own, in the program's folder,
+''' and lets a test act on its forms from outside: Do runs code on the program's thread, and Answer
+''' waits for the next message box, returns its text and presses one of its buttons.
+''' The amplifier stand-in reads its settings from the environment when the program connects.
+''' </summary>
+Friend Class AppRun
+    Implements IDisposable
+
+    Private Const TimeoutMs As Integer = 20000
+    Private ReadOnly runner As Thread
+    Public Failure As Exception
+
+    Public Sub New(ParamArray amplifier As String())
+        For Each name In {"PTUSB_MODEL", "PTUSB_AXES", "PTUSB_ALARM", "PTUSB_LOCK_REFUSE", "PTUSB_FAIL"}
+            Environment.SetEnvironmentVariable(name, Nothing)
+        Next
+        For Each setting In amplifier
+            Dim pair = setting.Split("="c)
+            Environment.SetEnvironmentVariable(pair(0), pair(1))
+        Next
+        Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
+        runner = New Thread(Sub()
+                                Try
+                                    MotorAutoSetup.My.MyApplication.Main(New String() {})
+                                Catch ex As Exception
+                                    Failure = ex
+                                End Try
+                            End Sub)
+        runner.SetApartmentState(ApartmentState.STA)
+        runner.IsBackground = True
+        runner.Start()
+    End Sub
+
+    ''' <summary>Waits for an open form of type T (and for its window), or fails the test.</summary>
+    Public Function WaitForm(Of T As Form)(Optional ByVal visible As Boolean = True) As T
+        Dim found As T = Nothing
+        WaitUntil(Function()
+                      found = OpenForms().OfType(Of T)().FirstOrDefault(Function(f) f.IsHandleCreated AndAlso (f.Visible OrElse Not visible))
+                      Return found IsNot Nothing
+                  End Function, GetType(T).Name)
+        Return found
+    End Function
+
+    Public Function MainForm() As MotorAutoSetup.FrmMain
+        Return WaitForm(Of MotorAutoSetup.FrmMain)()
+    End Function
+
+    ''' <summary>Runs the code on the program's thread and returns its result.</summary>
+    Public Function [Do](Of R)(ByVal code As Func(Of MotorAutoSetup.FrmMain, R)) As R
+        Dim main = WaitForm(Of MotorAutoSetup.FrmMain)(False)
+        Return CType(main.Invoke(code, main), R)
+    End Function
+
+    Public Sub [Do](ByVal code As Action(Of MotorAutoSetup.FrmMain))
+        Dim main = WaitForm(Of MotorAutoSetup.FrmMain)(False)
+        main.BeginInvoke(code, main)
+    End Sub
+
+    ''' <summary>Waits for the next message box, presses the button with this text, returns the message.</summary>
+    Public Function Answer(Optional ByVal button As String = "OK") As String
+        Dim box = WaitForm(Of Form)(True, Function(f) f.GetType().Name = "MessageBoxForm")
+        Dim text = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
+        box.Invoke(Sub() box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = button).PerformClick())
+        WaitUntil(Function() Not OpenForms().Contains(box), "message box to close")
+        Return text
+    End Function
+
+    Private Function WaitForm(Of T As Form)(ByVal visible As Boolean, ByVal match As Func(Of Form, Boolean)) As Form
+        Dim found As Form = Nothing
+        WaitUntil(Function()
+                      found = OpenForms().FirstOrDefault(Function(f) match(f) AndAlso f.IsHandleCreated AndAlso f.Visible)
+                      Return found IsNot Nothing
+                  End Function, "message box")
+        Return found
+    End Function
+
+    Private Shared Function OpenForms() As List(Of Form)
+        Try
+            Return Application.OpenForms.Cast(Of Form)().ToList()
+        Catch ex As InvalidOperationException
+            Return New List(Of Form)
+        End Try
+    End Function
+
+    Public Sub WaitUntil(ByVal condition As Func(Of Boolean), ByVal what As String)
+        Dim limit = DateTime.Now.AddMilliseconds(TimeoutMs)
+        Do Until condition()
+            If Failure IsNot Nothing Then Throw New Exception("The program failed", Failure)
+            If DateTime.Now > limit Then Throw New TimeoutException("Waited in vain for " & what)
+            Thread.Sleep(50)
+        Loop
+    End Sub
+
+    ''' <summary>Closes every form the program still has open and waits for its thread to end.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In OpenForms()
+            Try
+                f.BeginInvoke(Sub() f.Close())
+            Catch ex As InvalidOperationException
+            End Try
+        Next
+        runner.Join(TimeoutMs)
+        If Failure IsNot Nothing Then Throw New Exception("The program failed", Failure)
+    End Sub
+End Class
