@@ -130,6 +130,8 @@ Friend Class FrmType
 
             buf_index = List1.SelectedIndex
 
+            ' Mono ignores Close on a disabled form; the dialog result ends the dialog on both.
+            Me.DialogResult = DialogResult.OK
             Me.Close()
 
         Catch ex As Exception

@@ -80,7 +80,8 @@
  * pulse the operation stops after that many pulses and fails with detail 2, which the program
  * retries with a larger stop pulse. The scale set-up then turns the current vector by the CS
  * change angle (0 means 720 degrees) and reports what it saw: the scale counting backwards if
- * the scale is reversed, the CS order, and the pole position.
+ * the scale is reversed, the CS order, and the pole position, which it also stores in Pr3.26
+ * and Pr9.21.
  *
  * Environment, read at each PTUDL_Connect (identity and faults; the parameter tables, the token
  * and the rotor position live as long as the library is loaded):
@@ -374,6 +375,7 @@ static int found_scale, found_cs, found_pole;
 
 static struct {
     int mode;                   /* 0 idle */
+    int axis;
     int state;                  /* 0 idle, 1 running, 2 done, 3 failed */
     int detail;
     double t0, dur, t_fail;     /* start, length, time of failure (< dur) */
@@ -381,6 +383,7 @@ static struct {
     int16_t qv;                 /* q-axis voltage, counts */
     int32_t travel;             /* pulses moved by the lock */
     int step;                   /* mode 1 with an armed capture */
+    int scale, cs, pole;        /* mode 2 findings, kept when it ends well */
 } op;
 
 static struct {
@@ -549,6 +552,7 @@ static void op_start(int axis, int mode, const int16_t *w)
     double t = now();
     memset(&op, 0, sizeof op);
     op.mode = mode;
+    op.axis = axis;
     op.state = 1;
     op.t0 = t;
     op.result_state = 2;
@@ -587,15 +591,15 @@ static void op_start(int axis, int mode, const int16_t *w)
         if (op.dur > 5) op.dur = 5;
         if (stopped) { op.result_state = 3; op.result_detail = 2; op.t_fail = op.dur * 0.2; }
         else if (ppd * change < 1) { op.result_state = 3; op.result_detail = 9; op.t_fail = op.dur * 0.5; }
+        else if (id.fail[F_DIR]) { op.result_state = 3; op.result_detail = id.fail[F_DIR]; op.t_fail = op.dur * 0.5; }
         else {
             /* turn the vector; the scale counts against it when reversed */
             double counted = (id.scale_dir & 1 ? -1 : 1) * ppd * change;
             rotor_deg = fmod(change, 360.0);
-            found_scale = counted < 0;
-            found_cs = (id.scale_dir >> 1) & 1;
-            found_pole = id.pole;
+            op.scale = counted < 0;
+            op.cs = (id.scale_dir >> 1) & 1;
+            op.pole = id.pole;
         }
-        if (id.fail[F_DIR]) { op.result_state = 3; op.result_detail = id.fail[F_DIR]; op.t_fail = op.dur * 0.5; }
         break;
     }
     default:
@@ -616,6 +620,15 @@ static void op_poll(void)
     else if (op.result_state == 2 && e >= op.dur) {
         op.state = 2;
         if (op.step && wave.running) { wave.running = 0; wave.ready = 1; }
+        if (op.mode == 2) {                 /* the amplifier keeps what it found */
+            prm_t *q = uprm(op.axis, 3, 26);
+            found_scale = op.scale;
+            found_cs = op.cs;
+            found_pole = op.pole;
+            if (q) q->val = found_scale + 2 * found_cs;
+            q = uprm(op.axis, 9, 21);
+            if (q) q->val = found_pole;
+        }
     }
 }
 

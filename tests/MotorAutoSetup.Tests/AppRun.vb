@@ -12,6 +12,7 @@ Friend Class AppRun
 
     Private Const TimeoutMs As Integer = 20000
     Private ReadOnly runner As Thread
+    Private Shared stale As New List(Of Form)
     Public Failure As Exception
 
     Public Sub New(ParamArray amplifier As String())
@@ -23,6 +24,7 @@ Friend Class AppRun
             Environment.SetEnvironmentVariable(pair(0), pair(1))
         Next
         Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
+        stale = Application.OpenForms.Cast(Of Form)().ToList()
         runner = New Thread(Sub()
                                 Try
                                     MotorAutoSetup.My.MyApplication.Main(New String() {})
@@ -49,7 +51,7 @@ Friend Class AppRun
         Return WaitForm(Of MotorAutoSetup.FrmMain)()
     End Function
 
-    ''' <summary>Runs the code on the program's thread and returns its result.</summary>
+    ''' <summary>Runs the code on the program's thread; a Sub returns once it ends or opens a dialog.</summary>
     Public Function [Do](Of R)(ByVal code As Func(Of MotorAutoSetup.FrmMain, R)) As R
         Dim main = WaitForm(Of MotorAutoSetup.FrmMain)(False)
         Return CType(main.Invoke(code, main), R)
@@ -57,7 +59,9 @@ Friend Class AppRun
 
     Public Sub [Do](ByVal code As Action(Of MotorAutoSetup.FrmMain))
         Dim main = WaitForm(Of MotorAutoSetup.FrmMain)(False)
-        main.BeginInvoke(code, main)
+        Dim result = main.BeginInvoke(code, main)
+        WaitUntil(Function() result.IsCompleted OrElse OpenForms().Any(Function(f) f.Modal), "the program")
+        If result.IsCompleted Then main.EndInvoke(result)
     End Sub
 
     ''' <summary>Waits for the next message box, presses the button with this text, returns the message.</summary>
@@ -69,7 +73,7 @@ Friend Class AppRun
         Return text
     End Function
 
-    Private Function WaitForm(Of T As Form)(ByVal visible As Boolean, ByVal match As Func(Of Form, Boolean)) As Form
+    Public Function WaitForm(Of T As Form)(ByVal visible As Boolean, ByVal match As Func(Of Form, Boolean)) As Form
         Dim found As Form = Nothing
         WaitUntil(Function()
                       found = OpenForms().FirstOrDefault(Function(f) match(f) AndAlso f.IsHandleCreated AndAlso f.Visible)
@@ -80,7 +84,7 @@ Friend Class AppRun
 
     Private Shared Function OpenForms() As List(Of Form)
         Try
-            Return Application.OpenForms.Cast(Of Form)().ToList()
+            Return Application.OpenForms.Cast(Of Form)().Where(Function(f) Not f.IsDisposed AndAlso Not stale.Contains(f)).ToList()
         Catch ex As InvalidOperationException
             Return New List(Of Form)
         End Try
@@ -90,10 +94,18 @@ Friend Class AppRun
         Dim limit = DateTime.Now.AddMilliseconds(TimeoutMs)
         Do Until condition()
             If Failure IsNot Nothing Then Throw New Exception("The program failed", Failure)
-            If DateTime.Now > limit Then Throw New TimeoutException("Waited in vain for " & what)
+            If DateTime.Now > limit Then
+                Throw New TimeoutException("Waited in vain for " & what & "; open: " &
+                    String.Join(", ", OpenForms().Select(Function(f) f.GetType().Name & " " & f.Text)))
+            End If
             Thread.Sleep(50)
         Loop
     End Sub
+
+    ''' <summary>True once the program's thread has ended.</summary>
+    Public Function Ended() As Boolean
+        Return runner.Join(TimeoutMs)
+    End Function
 
     ''' <summary>Closes every form the program still has open and waits for its thread to end.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose

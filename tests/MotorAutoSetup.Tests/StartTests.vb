@@ -1,0 +1,69 @@
+Imports MotorAutoSetup
+
+''' <summary>J1 to J3: the program's start with a matching, an unknown and a multi-axis amplifier.</summary>
+Public Class StartTests
+    <Fact>
+    Public Sub StartEndsOnStepOneWithTheAmplifiersParameters()
+        Using app As New AppRun("PTUSB_TYPE=1")
+            app.WaitUntil(Function() app.Do(Function(f) f.Panel_IniPara.Enabled), "step 1")
+            Assert.Equal("MotorAutoSetup  A6 series : AMP6S01", app.Do(Function(f) f.Text))
+            Assert.Equal("3.0", app.Do(Function(f) f.P_9_06_Txtbx.Text))
+            Assert.False(app.Do(Function(f) f.Grp_AxisType.Visible))
+            Assert.Equal(2, app.Do(Function(f) f.ChartFFT.Series.Count))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnknownModelCodeAsksForTheSeries()
+        Using app As New AppRun("PTUSB_MODEL=XYZ100")
+            Dim choice = app.WaitForm(Of FrmType)()
+            choice.Invoke(Sub()
+                              choice.List1.SelectedIndex = 1
+                              choice.Btn_OK.PerformClick()
+                          End Sub)
+            app.WaitUntil(Function() app.Do(Function(f) f.Panel_IniPara.Enabled), "step 1")
+            Assert.Equal("MotorAutoSetup  A6 series : XYZ100", app.Do(Function(f) f.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CancelledSeriesChoiceEndsTheProgram()
+        Using app As New AppRun("PTUSB_MODEL=XYZ100")
+            Dim choice = app.WaitForm(Of FrmType)()
+            choice.Invoke(Sub() choice.Btn_Cancel.PerformClick())
+            Assert.StartsWith("Failed to series setting.", app.Answer())
+            Assert.True(app.Ended())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MultiAxisAmplifierAsksForTheAxisAndCanChangeIt()
+        Using app As New AppRun("PTUSB_TYPE=2")
+            Dim axis = app.WaitForm(Of FrmAxis)()
+            Assert.False(axis.Btn_Cancel.Visible)
+            axis.Invoke(Sub()
+                            axis.Cbx_AxisName.SelectedIndex = 1
+                            axis.Btn_OK.PerformClick()
+                        End Sub)
+            app.WaitUntil(Function() app.Do(Function(f) f.Panel_IniPara.Enabled), "step 1")
+            Assert.Equal("Axis-B", app.Do(Function(f) f.AxisType_Lbl.Text))
+            Assert.EndsWith(": Axis-B", app.Do(Function(f) f.Text))
+
+            app.Do(Sub(f) f.Btn_AxisType_Change.PerformClick())
+            axis = app.WaitForm(Of FrmAxis)()
+            axis.Invoke(Sub()
+                            axis.Cbx_AxisName.SelectedIndex = 0
+                            axis.Btn_OK.PerformClick()
+                        End Sub)
+            app.WaitUntil(Function() app.Do(Function(f) f.AxisType_Lbl.Text) = "Axis-A", "axis A")
+            Assert.EndsWith(": Axis-A", app.Do(Function(f) f.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RefusedLockIsReportedAtStart()
+        Using app As New AppRun("PTUSB_FAIL=lock")
+            Assert.Equal("Execution right error.", app.Answer())
+        End Using
+    End Sub
+End Class
