@@ -44,17 +44,22 @@
  *   0x53  mode, sub, 6 x int16                mode, sub, state, detail, word A, word B,
  *                                               word C, progress, travel int32, st
  *
- * Code 0x53 runs the amplifier's set-up operations. mode 0 stops and returns to idle; a nonzero
+ * Code 0x53 runs the amplifier's set-up operations. Mode 0 stops and returns to idle; a nonzero
  * mode starts an operation (state 1 running) and later sends of the same mode poll it until it
  * ends with state 2 (done) or 3 (failed, detail in the next byte); it then stays ended until a
- * mode 0. Mode 4: two-phase lock (current, overshoot %, change time ms, stop pulse). Mode 1:
- * current step (current, -, -, D4 | overshoot% << 8, -, missing-line margin %); word A of its
- * reply is the q-axis voltage, and when a capture was armed by 0x3A it records the step wave.
- * Mode 2: scale direction / CS set-up (current %, slope ms, stop pulse, CS change degrees,
- * speed mm/s, -); words A, B, C are scale reversed 0/1, CS reversed 0/1 and the pole position
- * in electrical degrees, progress runs 0..10. On types 1 and 2 code 0x53 needs the measurement
- * enable bit of system parameter 18-44 (bit 6, or bit 12 on type 2) set by the program.
- * Measurements (0x53, 0x4A, 0x3A) need the token and no alarm.
+ * mode 0. Details: 2 travel beyond the stop pulse, 3 overshoot beyond the limit, 6 current
+ * short of the command by more than the margin (missing line), 9 no scale pulses, 1 (or the
+ * one given) forced by PTUSB_FAIL.
+ *   Mode 4, two-phase lock: current, overshoot %, change time ms, stop pulse, 0, 0.
+ *   Mode 1, current step: current, D2, D3, D4 | overshoot % << 8, D6, missing-line margin %.
+ *     Word A of the reply is the q-axis voltage; when 0x3A armed a capture, it records the
+ *     step wave.
+ *   Mode 2, scale direction / CS set-up: current %, slope ms, stop pulse, CS change degrees,
+ *     speed mm/s, 0. Words A, B, C are scale reversed 0/1, CS reversed 0/1 and the pole
+ *     position in electrical degrees; progress runs 0..10.
+ * On types 1 and 2, code 0x53 needs the measurement enable bit of system parameter 18-44 (bit
+ * 6, or bit 12 on type 2) that the program sets around each call (0xA0 otherwise).
+ * Measurements (0x53, 0x4A, 0x3A) need the token (0x81 otherwise) and no alarm (0x82).
  *
  * Units. Currents in the 0x53 request and in the step wave are percent of the rated current
  * (Pr9.06, 0.1 Arms) times 60, with 100 % = sqrt(2) * Arms peak. White-noise samples: voltage
@@ -62,26 +67,28 @@
  * counts where 2000 is sqrt(2) * Arms. Sample word = (current count << 1) | excitation bit,
  * bit 1 meaning offset + amplitude and 0 offset - amplitude.
  *
- * The model. The winding is an R-L load, R ohm and L henry (PTUSB_MOTOR), at standstill. The
- * white noise is open loop: a 12-bit maximal-length sequence of +-amplitude around the offset
- * the program sent, held one capture sample, applied after the amplifier's delay, the current
- * integrated exactly; each word pairs the bit being applied with the mean current of the
- * sample that just ended. The capture sample is the program's FFT sampling period for the type
- * times (hold + 1). Steps and the
- * q-axis voltage come from the closed current loop: a PI controller with the gains the program
- * wrote to Pr9.13 and Pr9.14 (scaled the way the program computes them from L and R, so that
- * 100 % tuning ratio is a 1 kHz loop), voltage feed-forward Pr9.48 / Pr9.49 in percent of L di/dt
- * and R i, one control period of computation delay, the voltage limited to P-N / 1.5, at the
- * control period of the carrier (Pr9.11). The q-axis voltage is the loop's output voltage at the
- * end of a 0.3 s hold. The wave capture has 1024 samples per channel, channel 0 the current and
- * channel 1 the command, at (83.3 us on type 0, 125 us otherwise) x system parameter 18-0.
- * Position: the rotor rests at an electrical angle (PTUSB_POLE at power-up); a lock at angle 0
- * moves it there, and if that travel in scale pulses (Pr9.01/02/03/30) exceeds a nonzero stop
- * pulse the operation stops after that many pulses and fails with detail 2, which the program
- * retries with a larger stop pulse. The scale set-up then turns the current vector by the CS
- * change angle (0 means 720 degrees) and reports what it saw: the scale counting backwards if
- * the scale is reversed, the CS order, and the pole position, which it also stores in Pr3.26
- * and Pr9.21.
+ * The model. The winding is an R-L load, R ohm and L henry (PTUSB_MOTOR), at standstill.
+ * White noise is open loop: a 12-bit maximal-length sequence of +-amplitude around the offset
+ * the program sent, held one capture sample and applied after the amplifier's delay; the
+ * current is integrated exactly, and each word pairs the bit being applied with the mean
+ * current of the sample that just ended. The capture sample is the program's FFT sampling
+ * period for the type times (hold + 1). Over 4096 samples the current beyond Pr9.07 or the
+ * 15-bit range reports saturation (0x84).
+ * Steps and the q-axis voltage come from the closed current loop: a PI controller with the
+ * gains the program wrote to Pr9.13 and Pr9.14 (scaled the way the program computes them from
+ * L and R, so that a 100 % tuning ratio is a 1 kHz loop), voltage feed-forward Pr9.48 / Pr9.49
+ * in percent of L di/dt and R i, one control period of computation delay, the voltage limited
+ * to P-N / 1.5, run at the control period of the carrier (Pr9.11). The q-axis voltage is the
+ * loop's output voltage after a 0.3 s hold. The wave capture is a pulse of the command (on at
+ * sample 32, off 512 samples later), 1024 samples per channel, channel 0 the current and
+ * channel 1 the command, every (83.3 us on type 0, 125 us otherwise) x system parameter 18-0.
+ * Position: the rotor rests at an electrical angle (PTUSB_POLE at power-up). A lock pulls it to
+ * angle 0; if that travel in scale pulses (from Pr9.00/01/02/03/30) exceeds a nonzero stop
+ * pulse, it stops after that many pulses and fails with detail 2, which the program retries
+ * with a larger stop pulse. The scale set-up locks the same way, then turns the current vector
+ * by the CS change angle (0 means 720 degrees) and reports what it saw: the scale counting
+ * backwards if the scale is reversed, the CS order and the pole position, which it also stores
+ * in Pr3.26 and Pr9.21.
  *
  * Environment, read at each PTUDL_Connect (identity and faults; the parameter tables, the token
  * and the rotor position live as long as the library is loaded):
@@ -244,7 +251,8 @@ static const prm_t user_init[] = {
     { 9, 14,  100, 0,     32767, 0, 1 },    /* current loop integral gain */
     { 9, 20,    1, 0,         3, 0, 1 },    /* pole detection: 1 CS signal */
     { 9, 21,    0, 0,       360, 0, 1 },    /* CS phase, electrical degrees */
-    { 9, 30,    0, 0, 327670000, 0, 0 },    /* pulses per pole pair pitch, 0 = from Pr9.01/02 */
+    { 9, 30,    0, 0, 327670000, 0, 0 },    /* pulses per pole pitch (360 electrical degrees),
+                                               0 = from Pr9.01 / Pr9.02 */
     { 9, 48,    0, 0,       100, 0, 0 },    /* voltage feed-forward, L di/dt, % */
     { 9, 49,    0, 0,       100, 0, 0 },    /* voltage feed-forward, R i, % */
 };
@@ -405,9 +413,11 @@ static struct {
  * period in *v_last. */
 static void current_loop(int axis, const double *iref, int n, double *cur, double *v_last)
 {
-    double ts = ctrl_period(axis), ipk = rated_peak(axis) / sqrt(2.0);
-    double kp = uval(axis, 9, 13, 0) * V_DIV / (1206.24 * ipk);
-    double ki_ts = uval(axis, 9, 14, 0) * V_DIV / (22286.3 * ipk);
+    double ts = ctrl_period(axis), arms = rated_peak(axis) / sqrt(2.0);
+    /* inverse of the program's gain formulas (frmMain.11.vb FFTMeasure): Kp = L * 2 pi 1 kHz,
+     * Ki * Ts = R * 2 pi 1 kHz * Ts at 100 % */
+    double kp = uval(axis, 9, 13, 0) * V_DIV / (1206.24 * arms);
+    double ki_ts = uval(axis, 9, 14, 0) * V_DIV / (22286.3 * arms);
     double ff_r = uval(axis, 9, 49, 0) / 100.0, ff_l = uval(axis, 9, 48, 0) / 100.0;
     double vmax = PN_VOLT / 1.5, a = exp(-id.r * ts / id.l);
     double i = 0, integ = 0, v_prev = 0, v = 0, ref_prev = 0;
