@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports MotorAutoSetup
 
 ''' <summary>J14 to J16: the File and Help menus.</summary>
@@ -31,15 +30,6 @@ Public Class MenuTests
         File.Delete(saved)
     End Sub
 
-    Private Shared Sub Type(ByVal about As AboutBox, ByVal keys As String)
-        Dim press = GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance)
-        about.BeginInvoke(Sub()
-                              For Each key In keys
-                                  press.Invoke(about, {New KeyPressEventArgs(key)})
-                              Next
-                          End Sub)
-    End Sub
-
     <Fact>
     Public Sub AboutShowsVersionsAndSwitchesMakerMode()
         Using app = StepOne()
@@ -52,10 +42,10 @@ Public Class MenuTests
             Assert.StartsWith(" Version 1.0.0", versions)
             Assert.EndsWith(" Version 1.0", versions)
 
-            Type(about, "123470448")
+            Steps.Type(about, "123470448")
             Assert.Equal("Enter inernal mode.", app.Answer())
             Assert.StartsWith("MotorAutoSetup(Maker mode)  ", app.Do(Function(f) f.Text))
-            Type(about, "0000000")
+            Steps.Type(about, "0000000")
             Assert.Equal("Enter normal mode.", app.Answer())
             Assert.StartsWith("MotorAutoSetup  ", app.Do(Function(f) f.Text))
         End Using
