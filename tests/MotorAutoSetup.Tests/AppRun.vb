@@ -59,9 +59,15 @@ Friend Class AppRun
 
     Public Sub [Do](ByVal code As Action(Of MotorAutoSetup.FrmMain))
         Dim main = WaitForm(Of MotorAutoSetup.FrmMain)(False)
+        Dim modal = OpenForms().Where(Function(f) f.Modal).ToList()
         Dim result = main.BeginInvoke(code, main)
-        WaitUntil(Function() result.IsCompleted OrElse OpenForms().Any(Function(f) f.Modal), "the program")
+        WaitUntil(Function() result.IsCompleted OrElse OpenForms().Any(Function(f) f.Modal AndAlso Not modal.Contains(f)), "the program")
         If result.IsCompleted Then main.EndInvoke(result)
+    End Sub
+
+    ''' <summary>Presses a button of a dialog, as Do does on the main form.</summary>
+    Public Sub Press(ByVal button As Button)
+        [Do](Sub(f) button.PerformClick())
     End Sub
 
     ''' <summary>Waits for the next message box, presses the button with this text, returns the message.</summary>
@@ -109,13 +115,17 @@ Friend Class AppRun
 
     ''' <summary>Closes every form the program still has open and waits for its thread to end.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f In OpenForms()
+        Do
+            Dim open = OpenForms()
+            If open.Count = 0 OrElse Not runner.IsAlive Then Exit Do
+            Dim last = open.Last()
             Try
-                f.BeginInvoke(Sub() f.Close())
+                last.BeginInvoke(Sub() last.Close())
             Catch ex As InvalidOperationException
             End Try
-        Next
-        runner.Join(TimeoutMs)
+            WaitUntil(Function() Not OpenForms().Contains(last) OrElse Not runner.IsAlive, "the program's forms to close")
+        Loop
+        If Not runner.Join(TimeoutMs) Then Throw New TimeoutException("The program did not end")
         If Failure IsNot Nothing Then Throw New Exception("The program failed", Failure)
     End Sub
 End Class

@@ -64,7 +64,7 @@ Public Class ParameterTests
             app.Do(Sub(f) f.Btn_IniPara_Write.PerformClick())
             Dim reset = app.WaitForm(Of ResetMsgBox)()
             Assert.True(reset.Label1.Visible)
-            reset.Invoke(Sub() reset.Button1.PerformClick())
+            app.Press(reset.Button1)
             app.Do(Sub(f) f.P_9_10_Txtbx.Text = before)
             app.Do(Sub(f) f.Btn_IniPara_Read.PerformClick())
             Assert.Equal(written, app.Do(Function(f) f.P_9_10_Txtbx.Text))

@@ -30,7 +30,7 @@ Public Class StartTests
     Public Sub CancelledSeriesChoiceEndsTheProgram()
         Using app As New AppRun("PTUSB_MODEL=XYZ100")
             Dim choice = app.WaitForm(Of FrmType)()
-            choice.Invoke(Sub() choice.Btn_Cancel.PerformClick())
+            app.Press(choice.Btn_Cancel)
             Assert.StartsWith("Failed to series setting.", app.Answer())
             Assert.True(app.Ended())
         End Using

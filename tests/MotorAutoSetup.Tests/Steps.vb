@@ -9,7 +9,7 @@ Friend Module Steps
         app.WaitUntil(Function() app.Do(Function(f) f.Panel_IniPara.Enabled), "step 1")
         app.Do(Sub(f) f.Btn_IniPara_Write.PerformClick())
         Dim reset = app.WaitForm(Of ResetMsgBox)()
-        reset.Invoke(Sub() reset.Button1.PerformClick())
+        app.Press(reset.Button1)
         app.WaitUntil(Function() app.Do(Function(f) f.Panel_IniPara.Enabled), "the write")
         app.Do(Sub(f) f.Btn_NextPhase1.PerformClick())
         Return app
@@ -48,6 +48,6 @@ Friend Module Steps
         Dim about = app.WaitForm(Of AboutBox)()
         Type(about, "3470448")
         Assert.Equal("Enter inernal mode.", app.Answer())
-        about.Invoke(Sub() about.OKButton.PerformClick())
+        app.Press(about.OKButton)
     End Sub
 End Module
