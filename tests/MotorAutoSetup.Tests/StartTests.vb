@@ -17,6 +17,7 @@ Public Class StartTests
     Public Sub UnknownModelCodeAsksForTheSeries()
         Using app As New AppRun("PTUSB_MODEL=XYZ100")
             Dim choice = app.WaitForm(Of FrmType)()
+            app.WaitUntil(Function() CInt(choice.Invoke(Function() choice.List1.Items.Count)) = 3, "the series list")
             choice.Invoke(Sub()
                               choice.List1.SelectedIndex = 1
                               choice.Btn_OK.PerformClick()
@@ -36,10 +37,16 @@ Public Class StartTests
         End Using
     End Sub
 
+    Private Shared Function AxisDialog(ByVal app As AppRun) As FrmAxis
+        Dim axis = app.WaitForm(Of FrmAxis)()
+        app.WaitUntil(Function() CInt(axis.Invoke(Function() axis.Cbx_AxisName.Items.Count)) = 2, "the axis list")
+        Return axis
+    End Function
+
     <Fact>
     Public Sub MultiAxisAmplifierAsksForTheAxisAndCanChangeIt()
         Using app As New AppRun("PTUSB_TYPE=2")
-            Dim axis = app.WaitForm(Of FrmAxis)()
+            Dim axis = AxisDialog(app)
             Assert.False(axis.Btn_Cancel.Visible)
             axis.Invoke(Sub()
                             axis.Cbx_AxisName.SelectedIndex = 1
@@ -50,7 +57,7 @@ Public Class StartTests
             Assert.EndsWith(": Axis-B", app.Do(Function(f) f.Text))
 
             app.Do(Sub(f) f.Btn_AxisType_Change.PerformClick())
-            axis = app.WaitForm(Of FrmAxis)()
+            axis = AxisDialog(app)
             axis.Invoke(Sub()
                             axis.Cbx_AxisName.SelectedIndex = 0
                             axis.Btn_OK.PerformClick()

@@ -26,6 +26,14 @@ Public Class TuningTests
     End Sub
 
     <Fact>
+    Public Sub AlarmOnTheAmplifierKeepsStepOne()
+        Using app = Steps.GainTuning("PTUSB_ALARM=16")
+            Assert.Equal("Check the error occurrence on the driver.", app.Answer())
+            Assert.True(app.Do(Function(f) f.Panel_IniPara.Visible))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AutoTuningMeasuresTheWindingAndSetsTheGains()
         Using app = Steps.GainTuning("PTUSB_MOTOR=2,3")
             Steps.AutoTune(app)
@@ -106,6 +114,26 @@ Public Class TuningTests
             Assert.Equal("Phase [deg]", app.Do(Function(f) f.ChartFFT.Titles("Y2Axis").Text))
             Assert.Equal({"Gain", "Phase"}, app.Do(Function(f) f.ChartFFT.Series.Select(Function(s) s.Name).ToArray()))
             Assert.Equal(4095, app.Do(Function(f) f.ChartFFT.Series(0).Points.Count))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TooLowACurrentIsReported()
+        Using app = Steps.GainTuning()
+            app.Do(Sub(f) f.NumUD_Cul_cmd.Value = 2)
+            app.Do(Sub(f) f.Btn_CurAutoSet_Run.PerformClick())
+            app.Answer()
+            Assert.Contains("ErrorNo17:Current output is low.", app.Answer())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SlowWindingLowersTheTuningRatioToTheVoltageAvailable()
+        Using app = Steps.GainTuning("PTUSB_MOTOR=4,40")
+            Steps.AutoTune(app)
+            Dim ratio = app.Do(Function(f) f.NumericUpDown1.Value)
+            Assert.InRange(ratio, 1D, 29D)
+            Assert.Equal(CInt(CInt(app.Do(Function(f) f.Txtbx_Cur_prop_gain.Text)) * ratio / 100), CInt(app.Do(Function(f) f.Txtbx_Cur_prop_gain2.Text)))
         End Using
     End Sub
 End Class
