@@ -16,7 +16,7 @@ Friend Class AppRun
     Public Failure As Exception
 
     Public Sub New(ParamArray amplifier As String())
-        For Each name In {"PTUSB_MODEL", "PTUSB_AXES", "PTUSB_ALARM", "PTUSB_LOCK_REFUSE", "PTUSB_FAIL"}
+        For Each name In Environment.GetEnvironmentVariables().Keys.Cast(Of String)().Where(Function(n) n.StartsWith("PTUSB_")).ToList()
             Environment.SetEnvironmentVariable(name, Nothing)
         Next
         For Each setting In amplifier
@@ -75,7 +75,7 @@ Friend Class AppRun
         Dim box = WaitForm(Of Form)(True, Function(f) f.GetType().Name = "MessageBoxForm")
         Dim text = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
         box.Invoke(Sub() box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = button).PerformClick())
-        WaitUntil(Function() Not OpenForms().Contains(box), "message box to close")
+        WaitUntil(Function() Not box.Modal, "the message box to end")
         Return text
     End Function
 

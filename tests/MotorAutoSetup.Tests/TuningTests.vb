@@ -57,25 +57,29 @@ Public Class TuningTests
         End Using
     End Sub
 
-    Private Shared Function Overshoot(ByVal app As AppRun) As Double
-        Dim callout = app.Do(Function(f) CType(f.ChartFFT.Annotations(0), DataVisualization.Charting.CalloutAnnotation).Text)
-        Return CDbl(callout.Split("="c)(1).Replace("[%]", ""))
+    ''' <summary>Samples from the command's rise until the measured current reaches 90 % of it.</summary>
+    Private Shared Function RiseTime(ByVal app As AppRun) As Integer
+        Return app.Do(Function(f)
+                          Dim wave = CType(GetType(FrmMain).GetField("m_wdLoad", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), WaveData)
+                          Dim samples = Enumerable.Range(0, CInt(wave.GetNum()))
+                          Dim command = samples.Max(Function(i) wave.GetData(1, i))
+                          Return samples.First(Function(i) wave.GetData(0, i) >= 0.9 * command) - samples.First(Function(i) wave.GetData(1, i) >= 0.9 * command)
+                      End Function)
     End Function
 
     <Fact>
     Public Sub ManualTuningMeasuresTheStepWithTheGainsTyped()
         Using app = Steps.GainTuning()
             Steps.AutoTune(app)
-            Dim tuned = Overshoot(app)
+            Dim tuned = RiseTime(app)
             app.Do(Sub(f) f.Chkbx_Manual_Gain_Enable.Checked = True)
             Assert.True(app.Do(Function(f) f.Grp_Manual_GainTune.Enabled))
-            app.Do(Sub(f) f.NumericUpDown1.Value = 100)
-            Assert.Equal(app.Do(Function(f) f.Txtbx_Cur_prop_gain.Text), app.Do(Function(f) f.Txtbx_Cur_prop_gain2.Text))
-            app.Do(Sub(f) f.Txtbx_Cur_inte_gain2.Text = CStr(CInt(1.3 * CInt(f.Txtbx_Cur_inte_gain.Text))))
+            app.Do(Sub(f) f.NumericUpDown1.Value = 10)
+            Assert.Equal(CInt(CInt(app.Do(Function(f) f.Txtbx_Cur_prop_gain.Text)) / 10), CInt(app.Do(Function(f) f.Txtbx_Cur_prop_gain2.Text)))
             app.Do(Sub(f) f.Btn_Hakei_Sokutei.PerformClick())
             app.Answer()
             app.WaitUntil(Function() app.Do(Function(f) f.Btn_Hakei_Sokutei.Enabled), "the step measurement")
-            Assert.True(Overshoot(app) > tuned)
+            Assert.True(RiseTime(app) > tuned)
 
             app.Do(Sub(f) f.Txtbx_Cur_prop_gain2.Text = "0")
             app.Do(Sub(f) f.Btn_Hakei_Sokutei.PerformClick())
