@@ -70,4 +70,18 @@ Public Class ParameterTests
             Assert.Equal(written, app.Do(Function(f) f.P_9_10_Txtbx.Text))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub PolePitchChoiceSwitchesBetweenPr902AndPr930()
+        Using app = StepOne()
+            app.Do(Sub(f) f.chkbx_set_pole_pitch_sel.Checked = False)
+            Assert.True(app.Do(Function(f) f.P_9_30_Txtbx.Enabled))
+            Assert.False(app.Do(Function(f) f.P_9_02_Txtbx.Enabled))
+            Assert.Equal("0.00", app.Do(Function(f) f.P_9_02_Txtbx.Text))
+            app.Do(Sub(f) f.chkbx_set_pole_pitch_sel.Checked = True)
+            Assert.False(app.Do(Function(f) f.P_9_30_Txtbx.Enabled))
+            Assert.True(app.Do(Function(f) f.P_9_02_Txtbx.Enabled))
+            Assert.Equal("0", app.Do(Function(f) f.P_9_30_Txtbx.Text))
+        End Using
+    End Sub
 End Class
