@@ -2,7 +2,6 @@
 ' areas, series, titles, legends and annotations and draws plainly: a white background, the
 ' titles' text and each series of each chart area as a line.
 Imports System.ComponentModel
-Imports System.Drawing
 Imports System.Drawing.Drawing2D
 
 Namespace System.Windows.Forms.DataVisualization.Charting

@@ -1,8 +1,6 @@
 ' Stand-in for the chart control, written for MotorAutoSetup: the chart parts, collections and
 ' enums the program uses, and nothing more. They only keep what they are given; Chart.vb draws.
-Imports System.Collections
 Imports System.Collections.ObjectModel
-Imports System.Drawing
 
 Namespace System.Windows.Forms.DataVisualization.Charting
 

@@ -1,4 +1,3 @@
-Imports System.Drawing
 Imports MotorAutoSetup
 
 ''' <summary>J12 and J13: the scale and direction set-up of step 3 and the finish.</summary>

@@ -1,4 +1,3 @@
-Imports System.Drawing
 Imports MotorAutoSetup
 
 ''' <summary>J7 to J11: the current-loop gain tuning of step 2.</summary>
