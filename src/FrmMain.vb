@@ -171,9 +171,9 @@ Partial Public Class FrmMain
     Private Const ErrorNo02_DetectCommunicationUSB As Long = &H2       '//0x00000002
     Private Const ErrorNo03_MeasureStartError As Long = &H4            '//0x00000004
     Private Const ErrorNo04_LmtOverThrustCommand As Long = &H8         '//0x00000008
-    Private Const ErrorNo01_DrvAccess As Long = &H1
-    Private Const ErrorNo03_RSP_Err As Long = &H4
-    Private Const ErrorNo04_Cul_small As Long = &H8
+    Private Const ErrorNo01_DrvAccess As ULong = ErrorNo01_ConnectionFail
+    Private Const ErrorNo03_RSP_Err As Long = ErrorNo03_MeasureStartError
+    Private Const ErrorNo04_Cul_small As Long = ErrorNo04_LmtOverThrustCommand
     Private Const ErrorNo05_ERR_NOT_SRV_READY As Long = &H10           '//0x00000010
     Private Const ErrorNo06_ERR_OTHER_SRV_ON As Long = &H20            ' //0x00000020
     Private Const ErrorNo07_ERR_485 As Long = &H40                 ' //0x00000040
