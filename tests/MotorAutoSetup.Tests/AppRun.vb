@@ -47,6 +47,11 @@ Friend Class AppRun
         Return found
     End Function
 
+    ''' <summary>Waits until the program's start has ended on its enabled step-1 panel.</summary>
+    Public Sub WaitStepOne()
+        WaitUntil(Function() [Do](Function(f) f.Panel_IniPara.Enabled), "step 1")
+    End Sub
+
     Public Function MainForm() As MotorAutoSetup.FrmMain
         Return WaitForm(Of MotorAutoSetup.FrmMain)()
     End Function

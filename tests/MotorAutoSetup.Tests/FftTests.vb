@@ -24,7 +24,7 @@ Public Class FftTests
         Const N As Integer = 4096
         Dim pole = Math.Exp(-2 * Math.PI * 50 / N)
         Using app As New AppRun()
-            app.WaitUntil(Function() app.Do(Function(f) f.Panel_IniPara.Enabled), "step 1")
+            app.WaitStepOne()
             Dim fft = app.Do(Function(f)
                                  Dim field = Function(name As String) GetType(FrmMain).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance)
                                  field("PN_V").SetValue(f, 283)

@@ -3,16 +3,10 @@ Imports MotorAutoSetup
 
 ''' <summary>J14 to J16: the File and Help menus.</summary>
 Public Class MenuTests
-    Private Shared Function StepOne() As AppRun
-        Dim app As New AppRun()
-        app.WaitUntil(Function() app.Do(Function(f) f.Panel_IniPara.Enabled), "step 1")
-        Return app
-    End Function
-
     <Fact>
     Public Sub SaveDataWritesTheFileOfTheDialog()
         Dim saved As String = Nothing
-        Using app = StepOne()
+        Using app = Steps.StepOne()
             app.Do(Sub(f) f.Mnu_SaveData.PerformClick())
             Dim dialog = app.WaitForm(Of Form)(True, Function(f) f.GetType().Name = "DialogForm")
             dialog.Invoke(Sub()
@@ -32,7 +26,7 @@ Public Class MenuTests
 
     <Fact>
     Public Sub AboutShowsVersionsAndSwitchesMakerMode()
-        Using app = StepOne()
+        Using app = Steps.StepOne()
             app.Do(Sub(f) f.MnuHelpAbout.PerformClick())
             Dim about = app.WaitForm(Of AboutBox)()
             app.WaitUntil(Function() CStr(about.Invoke(Function() about.LabelDllName.Text)).StartsWith("fft.dll"), "the about box")
@@ -53,7 +47,7 @@ Public Class MenuTests
 
     <Fact>
     Public Sub ExitReleasesTheAmplifier()
-        Using app = StepOne()
+        Using app = Steps.StepOne()
             Dim main = app.MainForm()
             app.Do(Sub(f) f.MnuFileExit.PerformClick())
             Assert.True(app.Ended())

@@ -2,12 +2,6 @@ Imports MotorAutoSetup
 
 ''' <summary>J4 to J6: the step-1 parameter boxes, reading and writing them.</summary>
 Public Class ParameterTests
-    Private Shared Function StepOne(ByVal ParamArray amplifier As String()) As AppRun
-        Dim app As New AppRun(amplifier)
-        app.WaitUntil(Function() app.Do(Function(f) f.Panel_IniPara.Enabled), "step 1")
-        Return app
-    End Function
-
     Private Shared Sub Leave(ByVal app As AppRun, ByVal box As Func(Of FrmMain, Control))
         app.Do(Sub(f)
                    f.ActiveControl = box(f)
@@ -18,7 +12,7 @@ Public Class ParameterTests
 
     <Fact>
     Public Sub BoxesKeepOnlyDigitsAndLimitTheValueOnLeave()
-        Using app = StepOne()
+        Using app = Steps.StepOne()
             app.Do(Sub(f) f.P_9_04_Txtbx.Text = "1x2.5kg")
             Assert.Equal("12.5", app.Do(Function(f) f.P_9_04_Txtbx.Text))
             Leave(app, Function(f) f.P_9_04_Txtbx)
@@ -33,7 +27,7 @@ Public Class ParameterTests
 
     <Fact>
     Public Sub MotorTypeSwitchesLabelsAndUnits()
-        Using app = StepOne()
+        Using app = Steps.StepOne()
             app.Do(Sub(f) f.P_9_00_Cmbox.SelectedIndex = 2)
             Assert.Equal("r/min", app.Do(Function(f) f.P_9_10_UnitLbl.Text))
             Assert.True(app.Do(Function(f) f.P_9_03_Txtbx.Visible))
@@ -47,7 +41,7 @@ Public Class ParameterTests
 
     <Fact>
     Public Sub ReadShowsTheAmplifiersValuesAgain()
-        Using app = StepOne()
+        Using app = Steps.StepOne()
             Dim before = app.Do(Function(f) f.P_9_07_Txtbx.Text)
             app.Do(Sub(f) f.P_9_07_Txtbx.Text = "1")
             app.Do(Sub(f) f.Btn_IniPara_Read.PerformClick())
@@ -57,7 +51,7 @@ Public Class ParameterTests
 
     <Fact>
     Public Sub WriteStoresTheValuesInTheAmplifier()
-        Using app = StepOne()
+        Using app = Steps.StepOne()
             Dim before = app.Do(Function(f) f.P_9_10_Txtbx.Text)
             Dim written = CStr(CInt(before) + 100)
             app.Do(Sub(f) f.P_9_10_Txtbx.Text = written)
@@ -73,7 +67,7 @@ Public Class ParameterTests
 
     <Fact>
     Public Sub PolePitchChoiceSwitchesBetweenPr902AndPr930()
-        Using app = StepOne()
+        Using app = Steps.StepOne()
             app.Do(Sub(f) f.chkbx_set_pole_pitch_sel.Checked = False)
             Assert.True(app.Do(Function(f) f.P_9_30_Txtbx.Enabled))
             Assert.False(app.Do(Function(f) f.P_9_02_Txtbx.Enabled))

@@ -85,7 +85,7 @@ Public Class ScaleTests
     End Sub
 
     Private Shared Sub WriteStepOne(ByVal app As AppRun, ByVal motorType As Integer, ByVal resolution As String)
-        app.WaitUntil(Function() app.Do(Function(f) f.Panel_IniPara.Enabled), "step 1")
+        app.WaitStepOne()
         app.Do(Sub(f)
                    f.P_9_00_Cmbox.SelectedIndex = motorType
                    f.P_9_01_Txtbx.Text = resolution
@@ -100,7 +100,7 @@ Public Class ScaleTests
         Dim linear = 1, resolution = ""
         Try
             Using app As New AppRun()
-                app.WaitUntil(Function() app.Do(Function(f) f.Panel_IniPara.Enabled), "step 1")
+                app.WaitStepOne()
                 linear = app.Do(Function(f) f.P_9_00_Cmbox.SelectedIndex)
                 resolution = app.Do(Function(f) f.P_9_01_Txtbx.Text)
                 WriteStepOne(app, 2, "100000")

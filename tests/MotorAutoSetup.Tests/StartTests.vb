@@ -5,7 +5,7 @@ Public Class StartTests
     <Fact>
     Public Sub StartEndsOnStepOneWithTheAmplifiersParameters()
         Using app As New AppRun("PTUSB_TYPE=1")
-            app.WaitUntil(Function() app.Do(Function(f) f.Panel_IniPara.Enabled), "step 1")
+            app.WaitStepOne()
             Assert.Equal("MotorAutoSetup  A6 series : AMP6S01", app.Do(Function(f) f.Text))
             Assert.Equal("3.0", app.Do(Function(f) f.P_9_06_Txtbx.Text))
             Assert.False(app.Do(Function(f) f.Grp_AxisType.Visible))
@@ -22,7 +22,7 @@ Public Class StartTests
                               choice.List1.SelectedIndex = 1
                               choice.Btn_OK.PerformClick()
                           End Sub)
-            app.WaitUntil(Function() app.Do(Function(f) f.Panel_IniPara.Enabled), "step 1")
+            app.WaitStepOne()
             Assert.Equal("MotorAutoSetup  A6 series : XYZ100", app.Do(Function(f) f.Text))
         End Using
     End Sub
@@ -52,7 +52,7 @@ Public Class StartTests
                             axis.Cbx_AxisName.SelectedIndex = 1
                             axis.Btn_OK.PerformClick()
                         End Sub)
-            app.WaitUntil(Function() app.Do(Function(f) f.Panel_IniPara.Enabled), "step 1")
+            app.WaitStepOne()
             Assert.Equal("Axis-B", app.Do(Function(f) f.AxisType_Lbl.Text))
             Assert.EndsWith(": Axis-B", app.Do(Function(f) f.Text))
 

@@ -3,10 +3,16 @@ Imports MotorAutoSetup
 
 ''' <summary>The ways through the program's steps that several tests take.</summary>
 Friend Module Steps
+    ''' <summary>Starts the program and waits for its step-1 panel.</summary>
+    Function StepOne(ByVal ParamArray amplifier As String()) As AppRun
+        Dim app As New AppRun(amplifier)
+        app.WaitStepOne()
+        Return app
+    End Function
+
     ''' <summary>Starts the program, writes the step-1 parameters and goes on to gain tuning.</summary>
     Function GainTuning(ByVal ParamArray amplifier As String()) As AppRun
-        Dim app As New AppRun(amplifier)
-        app.WaitUntil(Function() app.Do(Function(f) f.Panel_IniPara.Enabled), "step 1")
+        Dim app = StepOne(amplifier)
         app.Do(Sub(f) f.Btn_IniPara_Write.PerformClick())
         Dim reset = app.WaitForm(Of ResetMsgBox)()
         app.Press(reset.Button1)

@@ -17,7 +17,7 @@ Public Class TuningTests
     <Fact>
     Public Sub NextNeedsTheParametersWritten()
         Using app As New AppRun()
-            app.WaitUntil(Function() app.Do(Function(f) f.Panel_IniPara.Enabled), "step 1")
+            app.WaitStepOne()
             app.Do(Sub(f) f.Btn_NextPhase1.PerformClick())
             Assert.Equal("Please press the write button.", app.Answer())
             Assert.True(app.Do(Function(f) f.Panel_IniPara.Visible))
