@@ -1,6 +1,7 @@
 ' Stand-in for the chart control, written for MotorAutoSetup: a Control that keeps its chart
 ' areas, series, titles, legends and annotations and draws plainly: a white background, the
-' titles' text and each series of each chart area as a line.
+' titles' text, each series of each chart area as a line and each visible callout. A mouse drag
+' over a chart area whose cursor allows selection zooms its axes to the dragged range.
 Imports System.ComponentModel
 Imports System.Drawing.Drawing2D
 
@@ -23,6 +24,12 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Public Property BorderlineColor As Color
         Public Property Palette As ChartColorPalette
 
+        ' Where each chart area was drawn last and the ranges its axes showed.
+        Private ReadOnly Plots As New List(Of PlotLayout)
+        ' The area a mouse drag is selecting in, Nothing when no drag is on, and the drag's ends.
+        Private dragPlot As PlotLayout
+        Private dragStart, dragEnd As Point
+
         Public Sub New()
             SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or
                      ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
@@ -31,6 +38,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             ChartAreas.Changed = changed
             Series.Changed = changed
             Titles.Changed = changed
+            Annotations.Changed = changed
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
@@ -44,6 +52,14 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             For Each s As Series In Series
                 s.Points.Changed = AddressOf Invalidate
             Next
+            For Each an As Annotation In Annotations
+                an.Changed = AddressOf Invalidate
+            Next
+            For Each area As ChartArea In ChartAreas
+                For Each axis As Axis In {area.AxisX, area.AxisY, area.AxisY2}
+                    axis.ScaleView.Changed = AddressOf Invalidate
+                Next
+            Next
             Invalidate()
         End Sub
 
@@ -52,6 +68,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             g.Clear(Color.White)
             If AntiAliasing <> 0 Then g.SmoothingMode = SmoothingMode.AntiAlias
             DrawTitles(g)
+            Plots.Clear()
             If ChartAreas.Count = 0 Then Return
             ' Areas share the space between the top and bottom title bands, one above another.
             Dim top As Single = Height * 0.1!, bottom As Single = Height * 0.9!
@@ -66,6 +83,15 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 Dim plot As New RectangleF(Width * 0.12!, top + areaH * a, Width * If(hasY2, 0.76!, 0.83!), areaH)
                 DrawArea(g, area, mine, plot, hasY2)
             Next
+            DrawCallouts(g)
+            If dragPlot IsNot Nothing Then
+                Dim sel As RectangleF = Selection()
+                Dim c As Color = dragPlot.Area.CursorX.SelectionColor
+                Using br As New SolidBrush(Color.FromArgb(96, c)), pen As New Pen(c)
+                    g.FillRectangle(br, sel)
+                    g.DrawRectangle(pen, sel.X, sel.Y, sel.Width, sel.Height)
+                End Using
+            End If
             MyBase.OnPaint(e)
         End Sub
 
@@ -100,23 +126,22 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Private Sub DrawArea(g As Graphics, area As ChartArea, mine As List(Of Series), plot As RectangleF, hasY2 As Boolean)
             g.DrawRectangle(Pens.Gray, plot.X, plot.Y, plot.Width, plot.Height)
             Dim logX As Boolean = area.AxisX.IsLogarithmic
-            Dim xr = Range(mine, Function(s) True, Function(p) p.XValue, logX, False)
-            Dim yr = Range(mine, Function(s) s.YAxisType <> AxisType.Secondary, Function(p) p.YValue, False, area.AxisY.IsStartedFromZero)
-            Dim y2r = Range(mine, Function(s) s.YAxisType = AxisType.Secondary, Function(p) p.YValue, False, area.AxisY2.IsStartedFromZero)
+            Dim xr = Zoomed(area.AxisX, Range(mine, Function(s) True, Function(p) p.XValue, logX, False))
+            Dim yr = Zoomed(area.AxisY, Range(mine, Function(s) s.YAxisType <> AxisType.Secondary, Function(p) p.YValue, False, area.AxisY.IsStartedFromZero))
+            Dim y2r = Zoomed(area.AxisY2, Range(mine, Function(s) s.YAxisType = AxisType.Secondary, Function(p) p.YValue, False, area.AxisY2.IsStartedFromZero))
             If xr Is Nothing Then Return
+            Dim layout As New PlotLayout With {.Area = area, .Series = mine, .Plot = plot, .XRange = xr, .YRange = yr, .Y2Range = y2r}
+            Plots.Add(layout)
             DrawLabels(g, area, plot, xr, yr, y2r, logX, hasY2)
             Dim state As GraphicsState = g.Save()
             g.SetClip(plot)
             For i As Integer = 0 To mine.Count - 1
                 Dim s As Series = mine(i)
-                Dim yy = If(s.YAxisType = AxisType.Secondary, y2r, yr)
-                If yy Is Nothing OrElse s.Points.Count < 2 Then Continue For
+                If s.Points.Count < 2 Then Continue For
                 Dim pts As New List(Of PointF)
                 For Each p As DataPoint In s.Points
-                    If Double.IsNaN(p.YValue) OrElse Double.IsInfinity(p.YValue) OrElse (logX AndAlso p.XValue <= 0) Then Continue For
-                    Dim fx As Double = (If(logX, Math.Log10(p.XValue), p.XValue) - xr.Item1) / (xr.Item2 - xr.Item1)
-                    Dim fy As Double = (p.YValue - yy.Item1) / (yy.Item2 - yy.Item1)
-                    pts.Add(New PointF(CSng(plot.X + fx * plot.Width), CSng(plot.Bottom - fy * plot.Height)))
+                    Dim pixel As PointF? = layout.ToPixel(p.XValue, p.YValue, s.YAxisType = AxisType.Secondary)
+                    If pixel.HasValue Then pts.Add(pixel.Value)
                 Next
                 If pts.Count < 2 Then Continue For
                 Dim c As Color = If(s.Color.IsEmpty, DefaultColors(Series.IndexOf(s) Mod DefaultColors.Length), s.Color)
@@ -127,6 +152,100 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Next
             g.Restore(state)
         End Sub
+
+        ' Draws each visible callout in a thin box beside its anchor: the data point it is tied to,
+        ' else (AnchorX, AnchorY) on the first area's axes, while the anchor is in view. Its Alignment
+        ' says where the anchor is on the box: TopLeft puts the box below and right of it,
+        ' MiddleCenter over it.
+        Private Sub DrawCallouts(g As Graphics)
+            If Plots.Count = 0 Then Return
+            For Each an As Annotation In Annotations
+                Dim callout As CalloutAnnotation = TryCast(an, CalloutAnnotation)
+                If callout Is Nothing OrElse Not callout.Visible Then Continue For
+                Dim layout As PlotLayout = Plots(0)
+                Dim x As Double = callout.AnchorX, y As Double = callout.AnchorY, secondary As Boolean = False
+                For Each plot As PlotLayout In Plots
+                    Dim s As Series = plot.Series.Find(Function(one) one.Points.Contains(callout.AnchorDataPoint))
+                    If s Is Nothing Then Continue For
+                    layout = plot
+                    x = callout.AnchorDataPoint.XValue
+                    y = callout.AnchorDataPoint.YValue
+                    secondary = s.YAxisType = AxisType.Secondary
+                Next
+                Dim anchor As PointF? = layout.ToPixel(x, y, secondary)
+                Dim view As RectangleF = RectangleF.Inflate(layout.Plot, 1, 1)
+                If Not anchor.HasValue OrElse Not view.Contains(anchor.Value) Then Continue For
+                Dim f As Font = If(callout.Font, Font)
+                Dim size As SizeF = g.MeasureString(callout.Text, f) + New SizeF(4, 4)
+                Dim box As New RectangleF(anchor.Value, size)
+                Dim a As Integer = callout.Alignment
+                ' The numbers of ContentAlignment: 1/16/256 left, 2/32/512 centre, 4/64/1024 right;
+                ' up to 4 top, up to 64 middle, the rest bottom.
+                If (a And &H111) <> 0 Then box.X += 6 Else If (a And &H222) <> 0 Then box.X -= size.Width / 2 Else box.X -= size.Width + 6
+                If a <= 4 Then box.Y += 6 Else If a <= 64 Then box.Y -= size.Height / 2 Else box.Y -= size.Height + 6
+                box.X = Math.Max(0, Math.Min(box.X, Width - size.Width - 1))
+                box.Y = Math.Max(0, Math.Min(box.Y, Height - size.Height - 1))
+                g.FillRectangle(Brushes.White, box)
+                g.DrawRectangle(Pens.Black, box.X, box.Y, box.Width, box.Height)
+                Using br As New SolidBrush(ForeColor)
+                    g.DrawString(callout.Text, f, br, box.X + 2, box.Y + 2)
+                End Using
+            Next
+        End Sub
+
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            MyBase.OnMouseDown(e)
+            dragPlot = Plots.Find(Function(p) p.Plot.Contains(e.Location) AndAlso
+                                      (p.Area.CursorX.IsUserSelectionEnabled OrElse p.Area.CursorY.IsUserSelectionEnabled))
+            dragStart = e.Location
+            dragEnd = e.Location
+        End Sub
+
+        Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
+            MyBase.OnMouseMove(e)
+            If dragPlot Is Nothing Then Return
+            dragEnd = e.Location
+            Invalidate()
+        End Sub
+
+        ' Zooms the dragged area's X axis to the selection's width (CursorX), and its Y and Y2 axes
+        ' to its height (CursorY). A drag of under 3 pixels on an axis leaves that axis as it is.
+        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            If dragPlot Is Nothing Then Return
+            Dim sel As RectangleF = Selection()
+            Dim layout As PlotLayout = dragPlot, plot As RectangleF = dragPlot.Plot, area As ChartArea = dragPlot.Area
+            dragPlot = Nothing
+            If area.CursorX.IsUserSelectionEnabled AndAlso sel.Width >= 3 Then
+                area.AxisX.ScaleView.View = Part(layout.XRange, (sel.Left - plot.Left) / plot.Width, (sel.Right - plot.Left) / plot.Width)
+            End If
+            If area.CursorY.IsUserSelectionEnabled AndAlso sel.Height >= 3 Then
+                Dim lo As Double = (plot.Bottom - sel.Bottom) / plot.Height, hi As Double = (plot.Bottom - sel.Top) / plot.Height
+                If layout.YRange IsNot Nothing Then area.AxisY.ScaleView.View = Part(layout.YRange, lo, hi)
+                If layout.Y2Range IsNot Nothing Then area.AxisY2.ScaleView.View = Part(layout.Y2Range, lo, hi)
+            End If
+            Invalidate()
+        End Sub
+
+        ' The dragged rectangle within its area's plot, across the whole plot on an axis that can't be selected.
+        Private Function Selection() As RectangleF
+            Dim plot As RectangleF = dragPlot.Plot
+            Dim sel As RectangleF = RectangleF.FromLTRB(Math.Min(dragStart.X, dragEnd.X), Math.Min(dragStart.Y, dragEnd.Y),
+                                                        Math.Max(dragStart.X, dragEnd.X), Math.Max(dragStart.Y, dragEnd.Y))
+            If Not dragPlot.Area.CursorX.IsUserSelectionEnabled Then sel = RectangleF.FromLTRB(plot.Left, sel.Top, plot.Right, sel.Bottom)
+            If Not dragPlot.Area.CursorY.IsUserSelectionEnabled Then sel = RectangleF.FromLTRB(sel.Left, plot.Top, sel.Right, plot.Bottom)
+            Return RectangleF.Intersect(sel, plot)
+        End Function
+
+        ' The part of a range between two fractions of it.
+        Private Shared Function Part(r As Tuple(Of Double, Double), lo As Double, hi As Double) As Tuple(Of Double, Double)
+            Return Tuple.Create(r.Item1 + lo * (r.Item2 - r.Item1), r.Item1 + hi * (r.Item2 - r.Item1))
+        End Function
+
+        ' An axis's zoomed range in place of its data's, where it has data and a zoom.
+        Private Shared Function Zoomed(axis As Axis, r As Tuple(Of Double, Double)) As Tuple(Of Double, Double)
+            Return If(r Is Nothing, Nothing, If(axis.ScaleView.View, r))
+        End Function
 
         ' Writes each axis's lowest and highest value at its ends.
         Private Sub DrawLabels(g As Graphics, area As ChartArea, plot As RectangleF, xr As Tuple(Of Double, Double),
@@ -182,6 +301,24 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             End If
             Return Tuple.Create(lo, hi)
         End Function
+
+        ' An area as drawn last: its plot rectangle, its series and the ranges its axes showed.
+        Private Class PlotLayout
+            Public Area As ChartArea
+            Public Series As List(Of Series)
+            Public Plot As RectangleF
+            Public XRange, YRange, Y2Range As Tuple(Of Double, Double)
+
+            ' The pixel of a value on the X axis and on the Y or Y2 axis; Nothing where it can't be drawn.
+            Public Function ToPixel(x As Double, y As Double, secondary As Boolean) As PointF?
+                Dim yr As Tuple(Of Double, Double) = If(secondary, Y2Range, YRange)
+                Dim logX As Boolean = Area.AxisX.IsLogarithmic
+                If yr Is Nothing OrElse Double.IsNaN(y) OrElse Double.IsInfinity(y) OrElse (logX AndAlso x <= 0) Then Return Nothing
+                If logX Then x = Math.Log10(x)
+                Return New PointF(CSng(Plot.X + (x - XRange.Item1) / (XRange.Item2 - XRange.Item1) * Plot.Width),
+                                  CSng(Plot.Bottom - (y - yr.Item1) / (yr.Item2 - yr.Item1) * Plot.Height))
+            End Function
+        End Class
 
     End Class
 

@@ -1,5 +1,6 @@
 ' Stand-in for the chart control, written for MotorAutoSetup: the chart parts, collections and
-' enums the program uses, and nothing more. They only keep what they are given; Chart.vb draws.
+' enums the program uses, and nothing more. They keep what they are given and tell the chart of
+' a change; Chart.vb draws and zooms.
 Imports System.Collections.ObjectModel
 
 Namespace System.Windows.Forms.DataVisualization.Charting
@@ -142,8 +143,14 @@ Namespace System.Windows.Forms.DataVisualization.Charting
 
     Public Class AxisScaleView
         Public Property SmallScrollMinSize As Double
-        ''' <summary>This stand-in never zooms, so there is nothing to undo.</summary>
+        Friend Changed As Action
+        ''' <summary>The range a mouse drag zoomed to (log10 of it on a logarithmic axis); Nothing shows all.</summary>
+        Friend View As Tuple(Of Double, Double)
+
+        ''' <summary>Returns the axis to its full range. This stand-in keeps one zoom, so any number of views undoes it.</summary>
         Public Sub ZoomReset(numberOfViews As Integer)
+            View = Nothing
+            If Changed IsNot Nothing Then Changed()
         End Sub
     End Class
 
@@ -230,11 +237,23 @@ Namespace System.Windows.Forms.DataVisualization.Charting
 
     Public MustInherit Class Annotation
         Inherits ChartNamedElement
-        Public Property Visible As Boolean = True
+        Friend Changed As Action
+        Private _visible As Boolean = True
         Public Property AnchorDataPoint As DataPoint
         Public Property AnchorX As Double = Double.NaN
         Public Property AnchorY As Double = Double.NaN
         Public Property Alignment As ContentAlignment = ContentAlignment.MiddleCenter
+
+        ''' <summary>Shows or hides the annotation; its chart repaints at once.</summary>
+        Public Property Visible As Boolean
+            Get
+                Return _visible
+            End Get
+            Set(value As Boolean)
+                _visible = value
+                If Changed IsNot Nothing Then Changed()
+            End Set
+        End Property
     End Class
 
     Public Class CalloutAnnotation

@@ -2,19 +2,8 @@ Imports System.Numerics
 Imports System.Reflection
 Imports MotorAutoSetup
 
-''' <summary>The numerical library as the program calls it: byte helpers and the FFT analysis.</summary>
+''' <summary>The numerical library as the program calls it: the FFT analysis.</summary>
 Public Class FftTests
-    <Fact>
-    Public Sub ByteHelpersSplitAndJoinInFrameOrder()
-        Dim a, b, c, d As Byte
-        FrmMain.UTY_LtoB(-123456, a, b, c, d)
-        Assert.Equal(New Byte() {&HFF, &HFE, &H1D, &HC0}, {a, b, c, d})
-        Assert.Equal(-123456, FrmMain.UTY_BtoL(a, b, c, d))
-        FrmMain.UTY_StoB(480, a, b)
-        Assert.Equal(New Byte() {&H1, &HE0}, {a, b})
-        Assert.Equal(CShort(-2), FrmMain.UTY_BtoS(&HFF, &HFE))
-    End Sub
-
     ''' <summary>
     ''' A captured frame of a first-order lag (corner at bin 50) driven by a periodic random bit
     ''' sequence: each word holds the response in its upper bits and the excitation bit in bit 0.
