@@ -160,9 +160,9 @@ Public Class Cmd
 
         Dim RetFlg As Boolean = False
 
-        ' These are relative paths, so the files are looked for in the current working directory,
-        ' not the application folder.
-        If Not (File.Exists("PTUsbDrvIF.dll")) Or Not (File.Exists("fft.dll")) Or Not (File.Exists("System.Windows.Forms.DataVisualization.dll")) Then
+        ' The files are looked for in the application folder, not the current working directory.
+        Dim appDir As String = My.Application.Info.DirectoryPath
+        If Not (File.Exists(Path.Combine(appDir, "PTUsbDrvIF.dll"))) Or Not (File.Exists(Path.Combine(appDir, "fft.dll"))) Or Not (File.Exists(Path.Combine(appDir, "System.Windows.Forms.DataVisualization.dll"))) Then
 
             MsgBox("Necessary PTUsbDrvIF.dll or System.Windows.Forms.DataVisualization.dll or fft.dll is not available, and exit.", MsgBoxStyle.OkOnly, "Confirmation of action environment")
 
@@ -249,7 +249,7 @@ Public Class Cmd
             If w_tmp < 0 Then
                 d_buf.AddRange(send_data.GetRange(0, d_buf(0)))
             ElseIf w_tmp > 0 Then
-                For w_cnt As Integer = 0 To w_tmp
+                For w_cnt As Integer = 0 To w_tmp - 1
                     send_data.Add(0)
                 Next
                 d_buf.AddRange(send_data)
@@ -547,7 +547,7 @@ Public Class StreamReaderEx
         Dim st As String
 
         st = ReadLine()
-        If st = Nothing Then
+        If st Is Nothing Then
             eof = True
             st = ""
         End If
@@ -568,8 +568,9 @@ Public Class StreamReaderEx
         Dim buffer(readCount - 1) As Char
 
         Try
-            If Me.Read(buffer, 0, buffer.Length) > 0 Then
-                Dim rd_char As String = New String(buffer)
+            Dim rd_len As Integer = Me.Read(buffer, 0, buffer.Length)
+            If rd_len > 0 Then
+                Dim rd_char As String = New String(buffer, 0, rd_len)
                 Return rd_char
 
             End If
@@ -582,7 +583,7 @@ Public Class StreamReaderEx
     Public Function input(ByRef sr As Object, ByRef value As String) As Boolean
 
         'Call input method.
-        Call input(value)
+        Return input(value)
 
     End Function
 
