@@ -36,9 +36,10 @@ Public Class Cmd
     Public Function LoadDll() As Boolean
         Dim ret As Boolean = False
 
-        ' All three files are checked in the working directory first. If any is absent, the method
+        ' All three files are checked in the application folder first. If any is absent, the method
         ' returns False before PTUDL is created.
-        If Not System.IO.File.Exists("PTUsbDrvIF.dll") Or Not System.IO.File.Exists("fft.dll") Or Not System.IO.File.Exists("System.Windows.Forms.DataVisualization.dll") Then
+        Dim appDir As String = My.Application.Info.DirectoryPath
+        If Not System.IO.File.Exists(System.IO.Path.Combine(appDir, "PTUsbDrvIF.dll")) Or Not System.IO.File.Exists(System.IO.Path.Combine(appDir, "fft.dll")) Or Not System.IO.File.Exists(System.IO.Path.Combine(appDir, "System.Windows.Forms.DataVisualization.dll")) Then
             MsgBox("Necessary PTUsbDrvIF.dll or System.Windows.Forms.DataVisualization.dll or fft.dll is not available, and exit.", MsgBoxStyle.OkOnly, "Confirmation of action environment")
         Else
             Try
@@ -55,7 +56,7 @@ Public Class Cmd
                 strName = "fft.dll" & vbCrLf
                 strVer = " Version " & VerNum.ToString & ".0.0" & vbCrLf
 
-                Dim VersionInfo As System.Diagnostics.FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo("PTUsbDrvIF.dll")
+                Dim VersionInfo As System.Diagnostics.FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(System.IO.Path.Combine(appDir, "PTUsbDrvIF.dll"))
                 strName = strName & "PTUsbDrvIF.dll"
                 strVer = strVer & " Version " & Replace(VersionInfo.FileVersion, ", ", ".")
 
@@ -152,14 +153,15 @@ Public Class Cmd
 
         Try
             ' The payload is fitted to the declared length: a longer list is cut, and a shorter
-            ' one is padded with zeros in the caller's own list. Any exception is swallowed, so a
-            ' Nothing send_data sends only the three header bytes.
+            ' one is padded with zeros in the caller's own list. A Nothing send_data is treated as
+            ' an empty list, so the payload is all zeros.
+            If send_data Is Nothing Then send_data = New List(Of Byte)
             Dim count As Integer = send_msg(0) - send_data.Count
             If count < 0 Then
                 send_msg.AddRange(send_data.GetRange(0, send_msg(0)))
             Else
                 If count > 0 Then
-                    For c As Integer = 0 To count
+                    For c As Integer = 0 To count - 1
                         send_data.Add(0)
                     Next
                 End If
