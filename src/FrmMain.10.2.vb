@@ -427,6 +427,9 @@ Partial Public Class FrmMain
                     Btn_Fft_sokutei.Enabled = True
                     Btn_QVoltage_det.Enabled = True
                     Btn_Decide.Enabled = True
+                    Btn_CurAutoSet_Run.Enabled = True
+                    Btn_Hakei_Sokutei.Enabled = True
+                    Chkbx_Manual_Gain_Enable.Enabled = True
                     NumUD_Cul_cmd.Enabled = True
                     Btn_tuuning_config.Enabled = True
                     Btn_Graph_Previous.Enabled = True
