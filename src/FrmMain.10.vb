@@ -380,6 +380,8 @@ Partial Public Class FrmMain
                 If time_out > 100 Then
                     Measure_Fail_No = Measure_Fail_No Or ErrorNo13_Initialization_Failed
                     cmp_wave_chk = True
+                    time_out = 0
+                    Exit Function
                 ElseIf rcv_buf(2) <> &H0 Then
                     time_out = time_out + 1
                     Pol_Judg_DetectQvoltage = True
@@ -427,6 +429,12 @@ Partial Public Class FrmMain
 
                         Timer_CurLoopDatPol.Enabled = False
                         Timer_CurLoopDatPol.Enabled = Start_DetectQvoltage()
+                        If Timer_CurLoopDatPol.Enabled = False Then
+                            ' The failed restart set an error bit, which the next tick reports.
+                            Timer_CurLoopDatPol.Enabled = True
+                            Pol_Judg_DetectQvoltage = False
+                            Exit Function
+                        End If
                     Else
                         Measure_Fail_No = Measure_Fail_No Or ErrorNo14_Abnormal_Termination
                         Measure_Fail_MoreInfo = rcv_buf(3)
@@ -445,6 +453,12 @@ Partial Public Class FrmMain
                         Pol_Judg_DetectQvoltage = True
                         Timer_CurLoopDatPol.Enabled = False
                         Timer_CurLoopDatPol.Enabled = Start_DetectQvoltage()
+                        If Timer_CurLoopDatPol.Enabled = False Then
+                            ' The failed restart set an error bit, which the next tick reports.
+                            Timer_CurLoopDatPol.Enabled = True
+                            Pol_Judg_DetectQvoltage = False
+                            Exit Function
+                        End If
                     Else
                         Measure_Fail_No = Measure_Fail_No Or ErrorNo16_Abnormal_response
                         Measure_Fail_MoreInfo = rcv_buf(3)
