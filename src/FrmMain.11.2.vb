@@ -506,14 +506,16 @@ Partial Public Class FrmMain
 
                 Case DetQvoltMode.INITIALIZE_TWOPHASE, DetQvoltMode.INITIALIZE_DETECT
 
-                    ' After more than 100 busy replies, the error is recorded but control still
-                    ' falls through to the state change below.
+                    ' After more than 100 busy replies, the error is recorded and polling ends
+                    ' without the state change below.
                     If No_RCV_Count > Num_No_RCV_Limit Then
 
                         Measure_Fail_No = Measure_Fail_No Or ErrorNo13_Initialization_Failed
 
                         '2回目以降の測定を開始できるようにする。
                         IsFirstAfterCompleted = True
+                        No_RCV_Count = 0
+                        Exit Function
 
                     ElseIf rcv_buf(2) <> &H0 Then
 
@@ -589,6 +591,12 @@ Partial Public Class FrmMain
                             ' restart leaves the state at INITIALIZE_TWOPHASE, so the If chain
                             ' below ends in its last Else.
                             Timer_CurLoopDatPol.Enabled = Start_DetectQvoltage()
+                            If Not Timer_CurLoopDatPol.Enabled Then
+                                ' The failed restart set an error bit, which the next tick reports.
+                                Timer_CurLoopDatPol.Enabled = True
+                                Pol_Judg_DetectQvoltage = False
+                                Exit Function
+                            End If
 
                         Else
 
@@ -611,6 +619,12 @@ Partial Public Class FrmMain
                             Pol_Judg_DetectQvoltage = True
                             Timer_CurLoopDatPol.Enabled = False
                             Timer_CurLoopDatPol.Enabled = Start_DetectQvoltage()
+                            If Not Timer_CurLoopDatPol.Enabled Then
+                                ' The failed restart set an error bit, which the next tick reports.
+                                Timer_CurLoopDatPol.Enabled = True
+                                Pol_Judg_DetectQvoltage = False
+                                Exit Function
+                            End If
 
                         Else
 
