@@ -260,9 +260,9 @@ Partial Public Class FrmMain
         btn_anno = New System.Windows.Forms.DataVisualization.Charting.CalloutAnnotation()
         btn_anno_2 = New System.Windows.Forms.DataVisualization.Charting.CalloutAnnotation()
 
-        ' Static: once set True it stays True for later calls, because nothing here sets it
-        ' back.
-        Static AnnoFlag As Boolean = False
+        ' Starts False on each call and is set True only when this measurement finds a
+        ' crossing.
+        Dim AnnoFlag As Boolean = False
 
         Peak = 0
         ChartFFT.Annotations.Clear()
@@ -419,14 +419,14 @@ Partial Public Class FrmMain
 
             'MECHATROLINK(AC8) @12-08-07
             Dim Torque As Integer = 0
-            ' Counts raw samples within ±200. A sample of exactly 0 passes both tests and
-            ' counts twice.
+            ' Counts raw samples within ±200. A sample of exactly 0 passes only the first test
+            ' and counts once.
             For i As Integer = 0 To WAVE_DATA_NOMAX * 4 - 1
 
                 If (0 <= RD_Original_OBuf(i) And RD_Original_OBuf(i) < 200) Then
                     Torque += 1
                 End If
-                If (-200 <= RD_Original_OBuf(i) And RD_Original_OBuf(i) <= 0) Then
+                If (-200 <= RD_Original_OBuf(i) And RD_Original_OBuf(i) < 0) Then
                     Torque += 1
                 End If
             Next
@@ -442,10 +442,14 @@ Partial Public Class FrmMain
         If MakerMode = True Then
             '???g?t?[?d???Γ_?x??????҂??Ђ??߂??̒l
             If AnnoFlag = True Then
-                ' Peak indexes the chart series, which skipped any zero-frequency bins when it
-                ' was built.
-                btn_anno.AnchorDataPoint = ChartFFT.Series(0).Points(Peak)
-                btn_anno_2.AnchorDataPoint = ChartFFT.Series(1).Points(Peak)
+                ' The chart series skipped any zero-frequency bins when it was built, so the
+                ' point index is Peak less the zero-frequency bins before it.
+                Dim ptIdx As Integer = Peak
+                For k As Integer = 0 To Peak - 1
+                    If m_fdLoad.GetFreq(k) = 0.0 Then ptIdx -= 1
+                Next
+                btn_anno.AnchorDataPoint = ChartFFT.Series(0).Points(ptIdx)
+                btn_anno_2.AnchorDataPoint = ChartFFT.Series(1).Points(ptIdx)
                 btn_anno.AnchorX = m_fdLoad.GetFreq(Peak) / (CInt(Txtbx_FftMaterial3.Text) + 1)
                 btn_anno.AnchorY = m_fdLoad.GetData(0, Peak)
                 btn_anno_2.AnchorX = i_max
