@@ -575,7 +575,7 @@ END_Func:
                 If (rcvbuf(5) And &H40) <> 0 Then
 
                     ' Response with a status concern, get a sample time (default)
-                    sample_time = WAVE_TIME_UNIT
+                    sample_time = If(ModeA6 = True, WAVE_TIME_UNIT_A6, WAVE_TIME_UNIT)
                     Exit Try
                 End If
 
