@@ -353,6 +353,7 @@ Partial Public Class FrmMain
                 P_9_30_Lbl.Visible = False
                 P_9_30_Txtbx.Visible = False
                 P_9_30_UnitLbl.Visible = False                      '9.30
+                Label64.Visible = False                             '9.30
                 chkbx_set_pole_pitch_sel.Visible = False            '9.30
                 chkbx_set_pole_pitch_sel.Checked = True
             End If
@@ -387,7 +388,7 @@ Partial Public Class FrmMain
         ' Value holds the drive's number scaled by 10^DecP, so the entered text is scaled the same
         ' way before comparing. With DecP 3, "1.250" becomes 1250. Yellow marks a difference and
         ' Window a match.
-        If Comparison_para(ParaPoint).Value <> Convert.ToDouble(chg_para, New CultureInfo(cultures_en)) * (10 ^ SndPara_ini(ParaPoint).DecP) Then
+        If Comparison_para(ParaPoint).Value <> Math.Round(Convert.ToDouble(chg_para, New CultureInfo(cultures_en)) * (10 ^ SndPara_ini(ParaPoint).DecP)) Then
             Return KnownColor.Yellow
         Else
             Return KnownColor.Window
@@ -538,14 +539,14 @@ Partial Public Class FrmMain
         ' Recomputed only when Pr9.06 or Pr9.07 loses focus. Otherwise the label keeps its last
         ' text.
         Dim Current_A_Dva_Pr9_07, thrust_Max_speed_Pr9_06 As Double
-        ' Implicit String-to-Double conversion, so empty or non-numeric text throws
-        ' InvalidCastException here, before the zero test.
-        Current_A_Dva_Pr9_07 = P_9_07_Txtbx.Text
-        thrust_Max_speed_Pr9_06 = P_9_06_Txtbx.Text
+        ' The boxes hold dot-decimal text, read under cultures_en; empty or non-numeric text throws
+        ' FormatException here, before the zero test.
+        Current_A_Dva_Pr9_07 = Convert.ToDouble(P_9_07_Txtbx.Text, New CultureInfo(cultures_en))
+        thrust_Max_speed_Pr9_06 = Convert.ToDouble(P_9_06_Txtbx.Text, New CultureInfo(cultures_en))
 
         ' Both values are Double, so dividing by zero would give Infinity and CInt would throw
         ' OverflowException. A zero in either box shows a blank percentage instead.
-        If P_9_07_Txtbx.Text <> 0 And P_9_06_Txtbx.Text <> 0 Then
+        If Current_A_Dva_Pr9_07 <> 0 And thrust_Max_speed_Pr9_06 <> 0 Then
             ' Example: Pr9.07 = 10 and Pr9.06 = 1 give 10 / 1.414 / 1 * 100 = 707, shown in red. A
             ' result of exactly 500 after CInt rounding is not flagged, since the test is strictly
             ' greater.
