@@ -107,6 +107,7 @@ Partial Public Class FrmMain
                 P_9_30_Lbl.Visible = False
                 P_9_30_Txtbx.Visible = False
                 P_9_30_UnitLbl.Visible = False
+                Label64.Visible = False
                 chkbx_set_pole_pitch_sel.Visible = False
                 chkbx_set_pole_pitch_sel.Checked = True
             End If
@@ -144,7 +145,7 @@ Partial Public Class FrmMain
         ' Drive values are stored as scaled integers. The entered text is scaled the same way
         ' before comparing, e.g. "1.234" with DecP 3 gives 1234. Yellow means the entry differs
         ' from what was read, Window means it matches.
-        If Comparison_para(ParaPoint).Value <> Convert.ToDouble(chg_para, New System.Globalization.CultureInfo(cultures_en)) * (10 ^ SndPara_ini(ParaPoint).DecP) Then
+        If Comparison_para(ParaPoint).Value <> Math.Round(Convert.ToDouble(chg_para, New System.Globalization.CultureInfo(cultures_en)) * (10 ^ SndPara_ini(ParaPoint).DecP)) Then
             Return KnownColor.Yellow
         Else
             Return KnownColor.Window
@@ -258,12 +259,12 @@ Partial Public Class FrmMain
         Dim irms As Double
         Dim Flim As Double
 
-        irms = CDbl(P_9_07_Txtbx.Text)
-        Flim = CDbl(P_9_06_Txtbx.Text)
+        irms = Convert.ToDouble(P_9_07_Txtbx.Text, New System.Globalization.CultureInfo(cultures_en))
+        Flim = Convert.ToDouble(P_9_06_Txtbx.Text, New System.Globalization.CultureInfo(cultures_en))
 
         ' With either value zero the percentage is left blank and the method returns before
-        ' dividing by zero. Both boxes must hold text that CDbl can parse.
-        If (CDbl(P_9_07_Txtbx.Text) = 0) Or (CDbl(P_9_06_Txtbx.Text) = 0) Then
+        ' dividing by zero. Both boxes must hold text that parses as a number.
+        If (irms = 0) Or (Flim = 0) Then
             Lbl_estmated_thrast.ForeColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.ControlText)
             Lbl_estmated_thrast.Text = "Estimated at     % thrust limit." & Chr(13) & Chr(10) &
                                         "( ([Pr9.07] / 2^(1/2) / [Pr9.06]) * 100 % )"
