@@ -145,9 +145,9 @@ Partial Public Class FrmMain
             Pr_Cur_Adj_Exist = False
         End If
         If Pr_Cur_Adj_Exist Then
-            ' When this read runs, its result replaces r, so the test below sees only the
-            ' A6Add_condition read.
-            r = COM_RecvUserParas(A6Add_condition)
+            ' When this read runs, its result is combined with r, so the test below needs both
+            ' reads to succeed.
+            r = COM_RecvUserParas(A6Add_condition) And r
         End If
 
         If r Then
@@ -344,6 +344,9 @@ Partial Public Class FrmMain
             Btn_direction_config.Enabled = False
             ' The retry count is reset for each new run.
             Dir_fail_count = 0
+            If StatusSenni = STA.ABNORMAL Then
+                StatusSenni = STA.NONE
+            End If
             Timer_Dir.Enabled = True
         Else
             MsgBox("Communication error.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
