@@ -85,6 +85,9 @@ Partial Public Class FrmMain
             ' Set only when the parameters were sent and the final memory write call returned
             ' True.
             Ini_write_flg = True
+        Else
+            COM_Lock(False)
+            Usb.Disconnection()
         End If
         Panel_IniPara.Enabled = True
     End Sub
@@ -116,21 +119,26 @@ Partial Public Class FrmMain
         SndPara_ini(1).Value = P_9_00_Cmbox.SelectedIndex
         ' Text is parsed with the cultures_en culture and scaled to an integer by 10^DecP, so
         ' "1.25" with DecP 3 becomes 1250. CInt rounds halves to the nearest even integer. A blank
-        ' or non-numeric box throws FormatException, which is not caught here.
-        SndPara_ini(2).Value = CInt(Convert.ToDouble(P_9_01_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(2).DecP))
-        SndPara_ini(3).Value = CInt(Convert.ToDouble(P_9_02_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(3).DecP))
-        SndPara_ini(4).Value = CInt(Convert.ToDouble(P_9_03_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(4).DecP))
-        SndPara_ini(5).Value = CInt(Convert.ToDouble(P_9_04_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(5).DecP))
-        SndPara_ini(6).Value = CInt(Convert.ToDouble(P_9_05_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(6).DecP))
-        SndPara_ini(7).Value = CInt(Convert.ToDouble(P_9_06_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(7).DecP))
-        SndPara_ini(8).Value = CInt(Convert.ToDouble(P_9_07_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(8).DecP))
-        SndPara_ini(9).Value = CInt(Convert.ToDouble(P_9_10_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(9).DecP))
-        SndPara_ini(10).Value = P_9_20_Cmbox.SelectedIndex
-        SndPara_ini(11).Value = CInt(Convert.ToDouble(P_0_13_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(11).DecP))
-        SndPara_ini(12).Value = CInt(Convert.ToDouble(P_6_15_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(12).DecP))
-        ' This parse also runs when Pr9-30 is disabled and its box is hidden, so the box must
-        ' still hold a number.
-        SndPara_ini(13).Value = CInt(Convert.ToDouble(P_9_30_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(13).DecP))
+        ' or non-numeric box throws FormatException, which is caught below and returns False.
+        Try
+            SndPara_ini(2).Value = CInt(Convert.ToDouble(P_9_01_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(2).DecP))
+            SndPara_ini(3).Value = CInt(Convert.ToDouble(P_9_02_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(3).DecP))
+            SndPara_ini(4).Value = CInt(Convert.ToDouble(P_9_03_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(4).DecP))
+            SndPara_ini(5).Value = CInt(Convert.ToDouble(P_9_04_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(5).DecP))
+            SndPara_ini(6).Value = CInt(Convert.ToDouble(P_9_05_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(6).DecP))
+            SndPara_ini(7).Value = CInt(Convert.ToDouble(P_9_06_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(7).DecP))
+            SndPara_ini(8).Value = CInt(Convert.ToDouble(P_9_07_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(8).DecP))
+            SndPara_ini(9).Value = CInt(Convert.ToDouble(P_9_10_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(9).DecP))
+            SndPara_ini(10).Value = P_9_20_Cmbox.SelectedIndex
+            SndPara_ini(11).Value = CInt(Convert.ToDouble(P_0_13_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(11).DecP))
+            SndPara_ini(12).Value = CInt(Convert.ToDouble(P_6_15_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(12).DecP))
+            ' This parse also runs when Pr9-30 is disabled and its box is hidden, so the box must
+            ' still hold a number.
+            SndPara_ini(13).Value = CInt(Convert.ToDouble(P_9_30_Txtbx.Text, New CultureInfo(cultures_en)) * Pow(10, SndPara_ini(13).DecP))
+        Catch ex As FormatException
+            MsgBox("Invalid parameter value.", MsgBoxStyle.Critical)
+            Exit Function
+        End Try
 
         If Pr9_30_Disen = False Then '9-30 enable
             'パラメータ送信
@@ -348,7 +356,7 @@ Partial Public Class FrmMain
             Me.ActiveControl = P_9_02_Txtbx
             P_9_03_Txtbx.Text = Convert.ToString(SndPara_ini(4).Value / Pow(10, SndPara_ini(4).DecP), New CultureInfo(cultures_en))
             Me.ActiveControl = P_9_03_Txtbx
-            P_9_04_Txtbx.Text = Convert.ToString(CDec(Convert.ToString(CDec(SndPara_ini(5).Value) / Pow(10, SndPara_ini(5).DecP), New CultureInfo(cultures_en))), New CultureInfo(cultures_en))
+            P_9_04_Txtbx.Text = Convert.ToString(Decimal.Parse(Convert.ToString(CDec(SndPara_ini(5).Value) / Pow(10, SndPara_ini(5).DecP), New CultureInfo(cultures_en)), NumberStyles.Float, New CultureInfo(cultures_en)), New CultureInfo(cultures_en))
             Me.ActiveControl = P_9_04_Txtbx
             P_9_05_Txtbx.Text = Convert.ToString(SndPara_ini(6).Value / Pow(10, SndPara_ini(6).DecP), New CultureInfo(cultures_en))
             Me.ActiveControl = P_9_05_Txtbx
@@ -480,6 +488,7 @@ Partial Public Class FrmMain
             If Usb.Connection() Then
 
                 If COM_Lock(True) = False Then
+                    Usb.Disconnection()
                     MsgBox("Communication error.", MsgBoxStyle.Critical)
                     Exit Sub
                 End If
@@ -629,7 +638,7 @@ Partial Public Class FrmMain
                     ' Line breaks become spaces so each history entry stays a single line.
                     Error_History(New_History_Point) = Replace(msg, vbNewLine, " ")
                     New_History_Point += 1
-                    StatusSenni = STA.ABNORMAL
+                    StatusSenni = STA.NONE
                 Else
                     StatusSenni = STA.INIT
                     Dir_fail_count += 1
