@@ -97,7 +97,7 @@ Partial Public Class FrmMain
 
         ' Pr9.04 is first formatted as a string under cultures_en, and only then converted to
         ' Decimal.
-        ResultForm.P_9_04_Txtbx.Text = Replace(CType(System.Convert.ToString(System.Convert.ToDouble(CDec(Me.Comparison_para(5).Value)) / Math.Pow(10, Me.Comparison_para(5).DecP), New System.Globalization.CultureInfo(cultures_en)), Decimal), ",", ".")
+        ResultForm.P_9_04_Txtbx.Text = Replace(Decimal.Parse(System.Convert.ToString(System.Convert.ToDouble(CDec(Me.Comparison_para(5).Value)) / Math.Pow(10, Me.Comparison_para(5).DecP), New System.Globalization.CultureInfo(cultures_en)), System.Globalization.NumberStyles.Float, New System.Globalization.CultureInfo(cultures_en)), ",", ".")
 
         ResultForm.P_9_05_Txtbx.Text = Replace(CType(Me.Comparison_para(6).Value / Math.Pow(10, Me.Comparison_para(6).DecP), Double), ",", ".")
         ResultForm.P_9_06_Txtbx.Text = Replace(CType(Me.Comparison_para(7).Value / Math.Pow(10, Me.Comparison_para(7).DecP), Double), ",", ".")
@@ -124,7 +124,7 @@ Partial Public Class FrmMain
         ResultForm.P_9_02_Txtbx_Af.Text = Replace(CType(Me.SndPara_ini(3).Value / Math.Pow(10, Me.SndPara_ini(3).DecP), Double), ",", ".")
         ResultForm.P_9_03_Txtbx_Af.Text = Replace(CType(Me.SndPara_ini(4).Value / Math.Pow(10, Me.SndPara_ini(4).DecP), Double), ",", ".")
 
-        ResultForm.P_9_04_Txtbx_Af.Text = Replace(CType(System.Convert.ToString(System.Convert.ToDouble(CDec(Me.SndPara_ini(5).Value)) / Math.Pow(10, Me.SndPara_ini(5).DecP), New System.Globalization.CultureInfo(cultures_en)), Decimal), ",", ".")
+        ResultForm.P_9_04_Txtbx_Af.Text = Replace(Decimal.Parse(System.Convert.ToString(System.Convert.ToDouble(CDec(Me.SndPara_ini(5).Value)) / Math.Pow(10, Me.SndPara_ini(5).DecP), New System.Globalization.CultureInfo(cultures_en)), System.Globalization.NumberStyles.Float, New System.Globalization.CultureInfo(cultures_en)), ",", ".")
 
         ResultForm.P_9_05_Txtbx_Af.Text = Replace(CType(Me.SndPara_ini(6).Value / Math.Pow(10, Me.SndPara_ini(6).DecP), Double), ",", ".")
         ResultForm.P_9_06_Txtbx_Af.Text = Replace(CType(Me.SndPara_ini(7).Value / Math.Pow(10, Me.SndPara_ini(7).DecP), Double), ",", ".")
