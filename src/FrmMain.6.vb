@@ -101,7 +101,7 @@ Partial Public Class FrmMain
 
         ' Pr9.04 is first formatted as a string with the cultures_en culture before the separator
         ' replacement.
-        fm.P_9_04_Txtbx.Text = Replace(CDec(Convert.ToString(Convert.ToDouble(CDec(Comparison_para(5).Value)) / (10 ^ Comparison_para(5).DecP), New Globalization.CultureInfo(cultures_en))), ",", ".")
+        fm.P_9_04_Txtbx.Text = Replace(Decimal.Parse(Convert.ToString(Convert.ToDouble(CDec(Comparison_para(5).Value)) / (10 ^ Comparison_para(5).DecP), New Globalization.CultureInfo(cultures_en)), Globalization.NumberStyles.Float, New Globalization.CultureInfo(cultures_en)), ",", ".")
 
         fm.P_9_05_Txtbx.Text = Replace(Comparison_para(6).Value / (10 ^ Comparison_para(6).DecP), ",", ".")
 
@@ -135,7 +135,7 @@ Partial Public Class FrmMain
 
         fm.P_9_03_Txtbx_Af.Text = Replace(SndPara_ini(4).Value / (10 ^ SndPara_ini(4).DecP), ",", ".")
 
-        fm.P_9_04_Txtbx_Af.Text = Replace(CDec(Convert.ToString(Convert.ToDouble(CDec(SndPara_ini(5).Value)) / (10 ^ SndPara_ini(5).DecP), New Globalization.CultureInfo(cultures_en))), ",", ".")
+        fm.P_9_04_Txtbx_Af.Text = Replace(Decimal.Parse(Convert.ToString(Convert.ToDouble(CDec(SndPara_ini(5).Value)) / (10 ^ SndPara_ini(5).DecP), New Globalization.CultureInfo(cultures_en)), Globalization.NumberStyles.Float, New Globalization.CultureInfo(cultures_en)), ",", ".")
 
         fm.P_9_05_Txtbx_Af.Text = Replace(SndPara_ini(6).Value / (10 ^ SndPara_ini(6).DecP), ",", ".")
 
