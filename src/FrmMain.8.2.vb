@@ -468,66 +468,78 @@ Partial Public Class FrmMain
         ' meaning, True after a failed DriverAccess.
         errCd = Usb.Connection()
         If errCd Then
+            Dim propGain As Integer, inteGain As Integer
+            Try
+                propGain = CInt(Txtbx_Cur_prop_gain2.Text)
+                inteGain = CInt(Txtbx_Cur_inte_gain2.Text)
+            Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+                MsgBox("Parameter writing failed.", MsgBoxStyle.Critical)
+                Exit Sub
+            End Try
             '排他制御スタート
             COM_Lock(True)
-            ' Each request is six bytes: &H9, a sub-code, then the value's four bytes appended
-            ' Byte4 first and Byte1 last. All three requests use this same order.
-            SndBuf.Add(&H9)
-            SndBuf.Add(&HD)
-            ' CInt throws when the text is not a number or does not fit an Integer. It rounds
-            ' fractions to the nearest even integer, so "2.5" is sent as 2 and "3.5" as 4.
-            Void = UTY_LtoB(CInt(Txtbx_Cur_prop_gain2.Text), Byte1, Byte2, Byte3, Byte4)
-            SndBuf.Add(Byte4)
-            SndBuf.Add(Byte3)
-            SndBuf.Add(Byte2)
-            SndBuf.Add(Byte1)
-            ' DriverAccess returns True on success; the Not turns errCd into a failure flag, the
-            ' opposite sense from its use with Connection above.
-            errCd = Not Usb.DriverAccess(&H617, 0, SndBuf, RcvBuf)
-            If errCd Then
-                MsgBox("Communication error." & vbCrLf & "Parameter writing failed.", MsgBoxStyle.Critical)
-                ' Leaving here stops the later requests, but any request the drive already
-                ' accepted stays applied. If the integral gain write fails, the proportional gain
-                ' has already been sent.
-                Exit Sub
-            End If
-            ' Both buffers are emptied so the next request holds only its own six bytes and no
-            ' reply bytes carry over.
-            SndBuf.Clear()
-            RcvBuf.Clear()
-            SndBuf.Add(&H9)
-            ' Sub-code &HE carries the integral gain and &HD the proportional gain, so swapping
-            ' the text boxes would swap the gains on the drive.
-            SndBuf.Add(&HE)
-            Void = UTY_LtoB(CInt(Txtbx_Cur_inte_gain2.Text), Byte1, Byte2, Byte3, Byte4)
-            SndBuf.Add(Byte4)
-            SndBuf.Add(Byte3)
-            SndBuf.Add(Byte2)
-            SndBuf.Add(Byte1)
-            errCd = Not Usb.DriverAccess(&H617, 0, SndBuf, RcvBuf)
-            If errCd Then
-                MsgBox("Communication error." & vbCrLf & "Parameter writing failed.", MsgBoxStyle.Critical)
-                Exit Sub
-            End If
-            SndBuf.Clear()
-            RcvBuf.Clear()
-            SndBuf.Add(&H9)
-            SndBuf.Add(&HC)
-            ' The third request always sends zero under sub-code &HC, after both gains.
-            Void = UTY_LtoB(0, Byte1, Byte2, Byte3, Byte4)
-            SndBuf.Add(Byte4)
-            SndBuf.Add(Byte3)
-            SndBuf.Add(Byte2)
-            SndBuf.Add(Byte1)
-            errCd = Not Usb.DriverAccess(&H617, 0, SndBuf, RcvBuf)
-            If errCd Then
-                MsgBox("Communication error." & vbCrLf & "Parameter writing failed.", MsgBoxStyle.Critical)
-                Exit Sub
-            End If
-            ' Reached only when all three requests succeeded.
-            COM_EEPUser()
-            MsgBox("Parameter writing completed.", MsgBoxStyle.OkOnly)
-            GainWrite_flg = True
+            Try
+                ' Each request is six bytes: &H9, a sub-code, then the value's four bytes appended
+                ' Byte4 first and Byte1 last. All three requests use this same order.
+                SndBuf.Add(&H9)
+                SndBuf.Add(&HD)
+                ' CInt above rejects text that is not a number or does not fit an Integer. It rounds
+                ' fractions to the nearest even integer, so "2.5" is sent as 2 and "3.5" as 4.
+                Void = UTY_LtoB(propGain, Byte1, Byte2, Byte3, Byte4)
+                SndBuf.Add(Byte4)
+                SndBuf.Add(Byte3)
+                SndBuf.Add(Byte2)
+                SndBuf.Add(Byte1)
+                ' DriverAccess returns True on success; the Not turns errCd into a failure flag, the
+                ' opposite sense from its use with Connection above.
+                errCd = Not Usb.DriverAccess(&H617, 0, SndBuf, RcvBuf)
+                If errCd Then
+                    MsgBox("Communication error." & vbCrLf & "Parameter writing failed.", MsgBoxStyle.Critical)
+                    ' Leaving here stops the later requests, but any request the drive already
+                    ' accepted stays applied. If the integral gain write fails, the proportional gain
+                    ' has already been sent.
+                    Exit Sub
+                End If
+                ' Both buffers are emptied so the next request holds only its own six bytes and no
+                ' reply bytes carry over.
+                SndBuf.Clear()
+                RcvBuf.Clear()
+                SndBuf.Add(&H9)
+                ' Sub-code &HE carries the integral gain and &HD the proportional gain, so swapping
+                ' the text boxes would swap the gains on the drive.
+                SndBuf.Add(&HE)
+                Void = UTY_LtoB(inteGain, Byte1, Byte2, Byte3, Byte4)
+                SndBuf.Add(Byte4)
+                SndBuf.Add(Byte3)
+                SndBuf.Add(Byte2)
+                SndBuf.Add(Byte1)
+                errCd = Not Usb.DriverAccess(&H617, 0, SndBuf, RcvBuf)
+                If errCd Then
+                    MsgBox("Communication error." & vbCrLf & "Parameter writing failed.", MsgBoxStyle.Critical)
+                    Exit Sub
+                End If
+                SndBuf.Clear()
+                RcvBuf.Clear()
+                SndBuf.Add(&H9)
+                SndBuf.Add(&HC)
+                ' The third request always sends zero under sub-code &HC, after both gains.
+                Void = UTY_LtoB(0, Byte1, Byte2, Byte3, Byte4)
+                SndBuf.Add(Byte4)
+                SndBuf.Add(Byte3)
+                SndBuf.Add(Byte2)
+                SndBuf.Add(Byte1)
+                errCd = Not Usb.DriverAccess(&H617, 0, SndBuf, RcvBuf)
+                If errCd Then
+                    MsgBox("Communication error." & vbCrLf & "Parameter writing failed.", MsgBoxStyle.Critical)
+                    Exit Sub
+                End If
+                ' Reached only when all three requests succeeded.
+                COM_EEPUser()
+                MsgBox("Parameter writing completed.", MsgBoxStyle.OkOnly)
+                GainWrite_flg = True
+            Finally
+                COM_Lock(False)
+            End Try
         Else
             MsgBox("Communication error." & vbCrLf & "Parameter writing failed.", MsgBoxStyle.Critical)
         End If
