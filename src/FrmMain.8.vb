@@ -504,74 +504,78 @@ Partial Public Class FrmMain
         End If
 
         COM_Lock(True)
-        Dim GainParameter_0 As Byte
-        Dim GainParameter_1 As Byte
-        Dim GainParameter_2 As Byte
-        Dim GainParameter_3 As Byte
+        Try
+            Dim GainParameter_0 As Byte
+            Dim GainParameter_1 As Byte
+            Dim GainParameter_2 As Byte
+            Dim GainParameter_3 As Byte
 
-        '*************************************************
-        '  Writing of current loop proportional gain
-        '*************************************************
-        cmd_list.Add(&H9)
-        cmd_list.Add(&HD)
-        ' Txtbx text reaches the Integer parameter through VB's implicit conversion, so text that
-        ' is not a number throws before anything is sent, and fractions are rounded to the nearest
-        ' even integer, e.g. "2.5" is sent as 2.
-        Void = UTY_LtoB(Txtbx_Cur_prop_gain2.Text, GainParameter_3, GainParameter_2, GainParameter_1, GainParameter_0)
-        ' The DLL fills its outputs into _3, _2, _1, _0 in that order, and the bytes go out from
-        ' _0 up, so the DLL's last output is sent first. The argument order and these Add calls
-        ' together fix the byte order on the wire; change both or neither.
-        cmd_list.Add(GainParameter_0)
-        cmd_list.Add(GainParameter_1)
-        cmd_list.Add(GainParameter_2)
-        cmd_list.Add(GainParameter_3)
-        ' Every failed write leaves the sub at once, so the load flag and the memory save never
-        ' follow a partial gain write.
-        If Not Me.Usb.DriverAccess(67095, Axis, cmd_list, ans_list) Then
-            MsgBox("Communication error." & vbCrLf & "Parameter writing failed.", MsgBoxStyle.Critical)
-            Exit Sub
-        End If
-        ' Both lists are reused, so they must be emptied before the next packet or the old bytes
-        ' would be sent again.
-        cmd_list.Clear()
-        ans_list.Clear()
-        '*************************************************
-        '  Writing of current loop integral gain
-        '*************************************************
-        cmd_list.Add(&H9)
-        cmd_list.Add(&HE)
-        Void = UTY_LtoB(Txtbx_Cur_inte_gain2.Text, GainParameter_3, GainParameter_2, GainParameter_1, GainParameter_0)
-        cmd_list.Add(GainParameter_0)
-        cmd_list.Add(GainParameter_1)
-        cmd_list.Add(GainParameter_2)
-        cmd_list.Add(GainParameter_3)
-        If Not Me.Usb.DriverAccess(67095, Axis, cmd_list, ans_list) Then
-            MsgBox("Communication error." & vbCrLf & "Parameter writing failed.", MsgBoxStyle.Critical)
-            Exit Sub
-        End If
-        cmd_list.Clear()
-        ans_list.Clear()
-        '*************************************************
-        '  Register of current loop gain load flag
-        '*************************************************
-        cmd_list.Add(&H9)
-        cmd_list.Add(&HC)
-        ' The load flag is written with the value 0.
-        Void = UTY_LtoB(0, GainParameter_3, GainParameter_2, GainParameter_1, GainParameter_0)
-        cmd_list.Add(GainParameter_0)
-        cmd_list.Add(GainParameter_1)
-        cmd_list.Add(GainParameter_2)
-        cmd_list.Add(GainParameter_3)
-        If Not Me.Usb.DriverAccess(67095, Axis, cmd_list, ans_list) Then
-            MsgBox("Communication error." & vbCrLf & "Parameter writing failed.", MsgBoxStyle.Critical)
-            Exit Sub
-        End If
-        ' Saving runs only after both gains and the load flag were accepted, so the stored values
-        ' always match what was just written.
-        COM_EEPUser()
-        MsgBox("Parameter writing completed.")
-        ' Set only when all three writes and the save have succeeded.
-        GainWrite_flg = True
+            '*************************************************
+            '  Writing of current loop proportional gain
+            '*************************************************
+            cmd_list.Add(&H9)
+            cmd_list.Add(&HD)
+            ' Txtbx text reaches the Integer parameter through VB's implicit conversion, so text that
+            ' is not a number throws before anything is sent, and fractions are rounded to the nearest
+            ' even integer, e.g. "2.5" is sent as 2.
+            Void = UTY_LtoB(Txtbx_Cur_prop_gain2.Text, GainParameter_3, GainParameter_2, GainParameter_1, GainParameter_0)
+            ' The DLL fills its outputs into _3, _2, _1, _0 in that order, and the bytes go out from
+            ' _0 up, so the DLL's last output is sent first. The argument order and these Add calls
+            ' together fix the byte order on the wire; change both or neither.
+            cmd_list.Add(GainParameter_0)
+            cmd_list.Add(GainParameter_1)
+            cmd_list.Add(GainParameter_2)
+            cmd_list.Add(GainParameter_3)
+            ' Every failed write leaves the sub at once, so the load flag and the memory save never
+            ' follow a partial gain write.
+            If Not Me.Usb.DriverAccess(67095, Axis, cmd_list, ans_list) Then
+                MsgBox("Communication error." & vbCrLf & "Parameter writing failed.", MsgBoxStyle.Critical)
+                Exit Sub
+            End If
+            ' Both lists are reused, so they must be emptied before the next packet or the old bytes
+            ' would be sent again.
+            cmd_list.Clear()
+            ans_list.Clear()
+            '*************************************************
+            '  Writing of current loop integral gain
+            '*************************************************
+            cmd_list.Add(&H9)
+            cmd_list.Add(&HE)
+            Void = UTY_LtoB(Txtbx_Cur_inte_gain2.Text, GainParameter_3, GainParameter_2, GainParameter_1, GainParameter_0)
+            cmd_list.Add(GainParameter_0)
+            cmd_list.Add(GainParameter_1)
+            cmd_list.Add(GainParameter_2)
+            cmd_list.Add(GainParameter_3)
+            If Not Me.Usb.DriverAccess(67095, Axis, cmd_list, ans_list) Then
+                MsgBox("Communication error." & vbCrLf & "Parameter writing failed.", MsgBoxStyle.Critical)
+                Exit Sub
+            End If
+            cmd_list.Clear()
+            ans_list.Clear()
+            '*************************************************
+            '  Register of current loop gain load flag
+            '*************************************************
+            cmd_list.Add(&H9)
+            cmd_list.Add(&HC)
+            ' The load flag is written with the value 0.
+            Void = UTY_LtoB(0, GainParameter_3, GainParameter_2, GainParameter_1, GainParameter_0)
+            cmd_list.Add(GainParameter_0)
+            cmd_list.Add(GainParameter_1)
+            cmd_list.Add(GainParameter_2)
+            cmd_list.Add(GainParameter_3)
+            If Not Me.Usb.DriverAccess(67095, Axis, cmd_list, ans_list) Then
+                MsgBox("Communication error." & vbCrLf & "Parameter writing failed.", MsgBoxStyle.Critical)
+                Exit Sub
+            End If
+            ' Saving runs only after both gains and the load flag were accepted, so the stored values
+            ' always match what was just written.
+            COM_EEPUser()
+            MsgBox("Parameter writing completed.")
+            ' Set only when all three writes and the save have succeeded.
+            GainWrite_flg = True
+        Finally
+            COM_Lock(False)
+        End Try
     End Sub
 
 End Class ' End of form class
