@@ -12,11 +12,12 @@ Partial Public Class FrmMain
     ''' <param name="SaveFilePath">保存ファイル名</param>
     ''' <remarks></remarks>
     Private Sub write_debug_data(ByVal SaveFilePath As String)   ' デバッグデータをSaveFilePathに書き込む
+        Dim dataOut As System.IO.StreamWriter = Nothing
         Try
             ' The file is written as Shift_JIS (code page 932), the same page used to decode
             ' Amp_ModelCode below.
             Dim utf8Enc As Encoding = Encoding.GetEncoding("Shift_JIS")
-            Dim dataOut As System.IO.StreamWriter = New System.IO.StreamWriter(SaveFilePath, False, utf8Enc)
+            dataOut = New System.IO.StreamWriter(SaveFilePath, False, utf8Enc)
             dataOut.Write("MotorAutoSetUp  " + String.Format("Version {0}", My.Application.Info.Version.ToString) + ",")      'AutoSetupのバージョン
             dataOut.Write(Encoding.GetEncoding(932).GetString(Amp_ModelCode) + ",")       ' CSV用
             ' Each element is written as a decimal number with no separator, so elements 1, 2 and
@@ -131,6 +132,7 @@ Partial Public Class FrmMain
             ' Close flushes the buffered text to the file.
             dataOut.Close()
         Catch ex As Exception
+            If dataOut IsNot Nothing Then dataOut.Dispose()
             ' Any exception, whether from opening the file, from CInt on a non-numeric
             ' Txtbx_FftMaterial3, or from a write, ends here with this one message.
             MsgBox("Save failed.", MsgBoxStyle.Exclamation)       '保存失敗
@@ -292,7 +294,9 @@ Partial Public Class FrmMain
         If Reftxtbox.Text = "" Then
             Reftxtbox.Text = "0"
         End If
-        Dim DecTxt As String = CStr(Convert.ToDouble(Reftxtbox.Text, New System.Globalization.CultureInfo(cultures_en)))
+        Dim DecVal As Double = 0
+        Double.TryParse(Reftxtbox.Text, System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, New System.Globalization.CultureInfo(cultures_en), DecVal)
+        Dim DecTxt As String = CStr(DecVal)
         '-------　範囲の定義
         Dim MaxLimit As Double
         Dim MiniLimit As Double
