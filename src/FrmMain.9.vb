@@ -481,6 +481,9 @@ Partial Public Class FrmMain
                     ProgressBar.Value = 0
                 Else
 
+                    Btn_CurAutoSet_Run.Enabled = True                      '電流IDPRUN実行
+                    Btn_Hakei_Sokutei.Enabled = True
+                    Chkbx_Manual_Gain_Enable.Enabled = True
                     Btn_Fft_sokutei.Enabled = True
                     Btn_QVoltage_det.Enabled = True
                     Btn_Decide.Enabled = True
