@@ -22,9 +22,9 @@ Public Class StreamReaderEx
     '              終端において、Eofにブル値を立て、空白を戻す
     '——————————————————————————————————————
     Public Function LineInput() As String
-        ' An empty line also compares equal to vbNullString in VB, so it sets eof as well.
+        ' ReadLine returns Nothing only at the end of the stream; an empty line is still a record.
         LineInput = Me.ReadLine()
-        If LineInput = vbNullString Then
+        If LineInput Is Nothing Then
             eof = True
             LineInput = ""
         End If
@@ -43,13 +43,13 @@ Public Class StreamReaderEx
     End Function
     Public Function InputString(ByVal readCount As Short) As String
 
-        ' readCount must be at least 1. A short read still returns readCount characters, with the
-        ' unread tail left as NUL.
+        ' readCount must be at least 1. A short read returns only the characters read.
         Dim data(readCount - 1) As Char
 
         Try
-            If MyBase.Read(data, 0, data.Length) > 0 Then
-                Dim result As String = New String(data)
+            Dim readLength As Integer = MyBase.Read(data, 0, data.Length)
+            If readLength > 0 Then
+                Dim result As String = New String(data, 0, readLength)
                 InputString = result
             Else
                 InputString = Nothing
@@ -68,7 +68,7 @@ Public Class StreamReaderEx
     '              03/5/15 デリミッタを分類、デリミッタと同じ文字をデータ化。08/04/08
     '——————————————————————————————————————
     Public Function input(ByRef sr As Object, ByRef value As String) As Boolean
-        input(value)
+        Return input(value)
     End Function
     ''' <summary>
     ''' A field ends at CRLF, at an unquoted comma, or at '#'. Quote marks only toggle the quoted
