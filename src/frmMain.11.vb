@@ -236,8 +236,8 @@ Partial Public Class FrmMain
         Dim ca As CalloutAnnotation = New CalloutAnnotation  'FFTグラフカーソル用差分表示
         Dim ca_phase As CalloutAnnotation = New CalloutAnnotation
 
-        ' Static, so the value carries over between calls.
-        Static Finite_Step_Flag As Boolean = False
+        ' Set only when this measurement finds the -45 degree point.
+        Dim Finite_Step_Flag As Boolean = False
 
         Max_Min_Index = 0       'Cursor 位置
 
@@ -433,12 +433,12 @@ Partial Public Class FrmMain
             n_o_ValueNum = 0
 
             For i As Integer = 0 To 4095
-                ' A sample of exactly 0 satisfies both tests and is counted twice.
+                ' A sample of exactly 0 satisfies only the first test and is counted once.
                 If (0 <= RD_Original_OBuf(i) And RD_Original_OBuf(i) < RD_VALUE) Then
                     n_o_ValueNum = n_o_ValueNum + 1
                 End If
 
-                If (-RD_VALUE <= RD_Original_OBuf(i) And RD_Original_OBuf(i) <= 0) Then
+                If (-RD_VALUE <= RD_Original_OBuf(i) And RD_Original_OBuf(i) < 0) Then
                     n_o_ValueNum = n_o_ValueNum + 1
                 End If
             Next
@@ -455,9 +455,10 @@ Partial Public Class FrmMain
         If (MakerMode = True) Then
             If (Finite_Step_Flag = True) Then
                 ' Annotations anchor to chart points, so in MakerMode ExecFFT fills the chart
-                ' through FFTGraphReflesh before this runs.
-                ca.AnchorDataPoint = ChartFFT.Series(0).Points(Max_Min_Index)
-                ca_phase.AnchorDataPoint = ChartFFT.Series(1).Points(Max_Min_Index)
+                ' through FFTGraphReflesh before this runs. The chart left out bin 0, whose
+                ' frequency is 0, so its point Max_Min_Index - 1 is bin Max_Min_Index.
+                ca.AnchorDataPoint = ChartFFT.Series(0).Points(Max_Min_Index - 1)
+                ca_phase.AnchorDataPoint = ChartFFT.Series(1).Points(Max_Min_Index - 1)
 
                 ca.AnchorX = ((m_fdLoad.GetFreq(Max_Min_Index)) / (CInt(Txtbx_FftMaterial3.Text) + 1))
                 ca.AnchorY = ((m_fdLoad.GetData(0, Max_Min_Index)))
