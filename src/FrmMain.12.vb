@@ -607,9 +607,7 @@ Partial Public Class FrmMain
 
                 '応答コードの確認処理。
                 If (ReceiveDataList(5) And &H40) Then
-                    ' When flag &H40 is set, the fixed WAVE_TIME_UNIT is used whatever the axis
-                    ' type.
-                    sample_cycle_temp = WAVE_TIME_UNIT
+                    ' When flag &H40 is set, Finally falls back to the unit of the axis type.
                     Exit Sub
                 End If
                 If (ReceiveDataList(5) And &H80) Then
