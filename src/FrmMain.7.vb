@@ -60,6 +60,7 @@ Partial Public Class FrmMain
 
         ' Every failure after this point releases the lock and disconnects before returning.
         If COM_Lock(True) = False Then
+            Usb.Disconnection()
             MsgBox("Communication error." & vbCrLf & "Please press the button to start the driver.", MsgBoxStyle.Critical)
             Exit Function
         End If
