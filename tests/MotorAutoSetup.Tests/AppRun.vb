@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Threading
 
 ''' <summary>
-''' Runs the program's own start (My.MyApplication) on a thread of its own, in the program's folder,
+''' Runs the program's own start (My.MyApplication) on a thread of its own, from a folder not its own,
 ''' and lets a test act on its forms from outside: Do runs code on the program's thread, and Answer
 ''' waits for the next message box, returns its text and presses one of its buttons.
 ''' The amplifier stand-in reads its settings from the environment when the program connects.
@@ -23,7 +23,7 @@ Friend Class AppRun
             Dim pair = setting.Split("="c)
             Environment.SetEnvironmentVariable(pair(0), pair(1))
         Next
-        Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
+        Environment.CurrentDirectory = IO.Path.GetTempPath()
         stale = Application.OpenForms.Cast(Of Form)().ToList()
         runner = New Thread(Sub()
                                 Try

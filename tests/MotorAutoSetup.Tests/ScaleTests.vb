@@ -59,6 +59,10 @@ Public Class ScaleTests
             Assert.Equal("Abnormal termination." & vbCrLf & "More information = 2,2,2,2", app.Answer())
             Assert.True(app.Do(Function(f) f.Btn_AutoDirRun.Enabled))
             Assert.Equal(Color.DarkGray, app.Do(Function(f) f.Lbl_Finish.BackColor))
+
+            Environment.SetEnvironmentVariable("PTUSB_FAIL", Nothing)
+            Run(app)
+            CloseResult(app, Finish(app))
         End Using
     End Sub
 

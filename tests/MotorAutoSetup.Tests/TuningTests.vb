@@ -87,6 +87,20 @@ Public Class TuningTests
     End Sub
 
     <Fact>
+    Public Sub FailedStepMeasurementInMakerModeCanBeRepeated()
+        Using app = Steps.GainTuning()
+            Steps.AutoTune(app)
+            Steps.MakerMode(app)
+            app.Do(Sub(f) f.Chkbx_Manual_Gain_Enable.Checked = True)
+            Environment.SetEnvironmentVariable("PTUSB_FAIL", "step")
+            app.Do(Sub(f) f.Btn_Hakei_Sokutei.PerformClick())
+            app.Answer()
+            Assert.Contains("ErrorNo", app.Answer())
+            app.WaitUntil(Function() app.Do(Function(f) f.Btn_Hakei_Sokutei.Enabled And f.Chkbx_Manual_Gain_Enable.Enabled), "the buttons")
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GainsMustBeWrittenBeforeTheScaleStep()
         Using app = Steps.GainTuning()
             app.Do(Sub(f) f.Btn_Graph_Next.PerformClick())
