@@ -46,6 +46,16 @@ Public Class ParameterTests
             app.Do(Sub(f) f.P_9_07_Txtbx.Text = "1")
             app.Do(Sub(f) f.Btn_IniPara_Read.PerformClick())
             Assert.Equal(before, app.Do(Function(f) f.P_9_07_Txtbx.Text))
+
+            Dim weight = app.Do(Function(f) f.P_9_04_Txtbx.Text)
+            Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Try
+                app.Do(Sub(f) f.Btn_IniPara_Read.PerformClick())
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
+            Assert.Equal(weight, app.Do(Function(f) f.P_9_04_Txtbx.Text))
         End Using
     End Sub
 
