@@ -1,7 +1,7 @@
 Imports System.IO
 Imports MotorAutoSetup
 
-''' <summary>J14 to J16: the File and Help menus.</summary>
+''' <summary>The File and Help menus.</summary>
 Public Class MenuTests
     <Fact>
     Public Sub SaveDataWritesTheFileOfTheDialog()

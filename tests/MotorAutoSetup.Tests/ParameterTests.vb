@@ -1,6 +1,6 @@
 Imports MotorAutoSetup
 
-''' <summary>J4 to J6: the step-1 parameter boxes, reading and writing them.</summary>
+''' <summary>The step-1 parameter boxes, reading and writing them.</summary>
 Public Class ParameterTests
     Private Shared Sub Leave(ByVal app As AppRun, ByVal box As Func(Of FrmMain, Control))
         app.Do(Sub(f)

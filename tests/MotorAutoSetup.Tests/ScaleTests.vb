@@ -1,6 +1,6 @@
 Imports MotorAutoSetup
 
-''' <summary>J12 and J13: the scale and direction set-up of step 3 and the finish.</summary>
+''' <summary>The scale and direction set-up of step 3 and the finish.</summary>
 Public Class ScaleTests
     Private Shared Sub Run(ByVal app As AppRun)
         app.Do(Sub(f) f.Btn_AutoDirRun.PerformClick())

@@ -1,6 +1,6 @@
 Imports MotorAutoSetup
 
-''' <summary>J1 to J3: the program's start with a matching, an unknown and a multi-axis amplifier.</summary>
+''' <summary>The program's start with a matching, an unknown and a multi-axis amplifier.</summary>
 Public Class StartTests
     <Fact>
     Public Sub StartEndsOnStepOneWithTheAmplifiersParameters()

@@ -1,6 +1,6 @@
 Imports MotorAutoSetup
 
-''' <summary>J7 to J11: the current-loop gain tuning of step 2.</summary>
+''' <summary>The current-loop gain tuning of step 2.</summary>
 Public Class TuningTests
     <Fact>
     Public Sub NextLeadsToGainTuningAndPreviousBack()
