@@ -64,7 +64,7 @@ Partial Public Class FrmMain
             WriteDataList.Add(data4)
 
             If (Usb.DriverAccess(67095, Axis, WriteDataList, ReceiveDataList) = False) Then
-                Measure_Fail_No = Measure_Fail_No Or &H1
+                Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
                 Exit Function
             End If
             ' The stored condition is updated only after the device accepted the write.
@@ -84,7 +84,7 @@ Partial Public Class FrmMain
             WriteDataList.Add(data4)
 
             If (Usb.DriverAccess(67095, Axis, WriteDataList, ReceiveDataList) = False) Then
-                Measure_Fail_No = Measure_Fail_No Or &H1
+                Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
                 Exit Function
             End If
             A6Add_condition(1).Value = CInt(Txtbx_Cur_adjust2.Text)
@@ -109,7 +109,7 @@ Partial Public Class FrmMain
         WriteDataList.Add(data4)
 
         If (Usb.DriverAccess(67095, Axis, WriteDataList, ReceiveDataList) = False) Then
-            Measure_Fail_No = Measure_Fail_No Or &H1
+            Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
         End If
 
@@ -131,7 +131,7 @@ Partial Public Class FrmMain
         WriteDataList.Add(data4)
 
         If (Usb.DriverAccess(67095, Axis, WriteDataList, ReceiveDataList) = False) Then
-            Measure_Fail_No = Measure_Fail_No Or &H1
+            Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
         End If
 
@@ -161,7 +161,7 @@ Partial Public Class FrmMain
                         retryPolar_cnt = retryPolar_cnt + 1
                         Continue Do
                     Else
-                        Measure_Fail_No = Measure_Fail_No Or &H2
+                        Measure_Fail_No = Measure_Fail_No Or ErrorNo02_DetectCommunicationUSB
                         Exit Function
                     End If
                 End If
@@ -229,7 +229,7 @@ Partial Public Class FrmMain
         WriteDataList.Add(data4)
 
         If (Usb.DriverAccess(67143, Axis, WriteDataList, ReceiveDataList) = False) Then
-            Measure_Fail_No = Measure_Fail_No Or &H1
+            Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
         End If
 
@@ -247,7 +247,7 @@ Partial Public Class FrmMain
         WriteDataList.Add(&HFF)
 
         If (Usb.DriverAccess(394618, Axis, WriteDataList, ReceiveDataList) = False) Then
-            Measure_Fail_No = Measure_Fail_No Or &H1
+            Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
         End If
 
@@ -255,7 +255,7 @@ Partial Public Class FrmMain
         ' treated as a failure.
         code = COM_Err(ReceiveDataList(ReceiveDataList.Count - 1), &HFF)
         If (code <> 0) Then
-            Measure_Fail_No = Measure_Fail_No Or &H4
+            Measure_Fail_No = Measure_Fail_No Or ErrorNo03_RSP_Err
             Exit Function
         End If
 
@@ -304,14 +304,14 @@ Partial Public Class FrmMain
         Next loop_cnt
 
         If (Usb.DriverAccess(1447226, Axis, WriteDataList, ReceiveDataList) = False) Then
-            Measure_Fail_No = Measure_Fail_No Or &H1
+            Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
         End If
 
         '応答コード＋エラーコードを判定する
         code = COM_Err(ReceiveDataList(ReceiveDataList.Count - 1), &HFF)
         If (code <> 0) Then
-            Measure_Fail_No = Measure_Fail_No Or &H4
+            Measure_Fail_No = Measure_Fail_No Or ErrorNo03_RSP_Err
             Exit Function
         End If
 
@@ -329,7 +329,7 @@ Partial Public Class FrmMain
 
         'アンプの状態を取得する
         If (Usb.DriverAccess(1117779, Axis, WriteDataList, ReceiveDataList) = False) Then
-            Measure_Fail_No = Measure_Fail_No Or &H1
+            Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Call Set_FuncEnable_Sys(False)
             Exit Function
         Else

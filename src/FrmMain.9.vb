@@ -228,19 +228,19 @@ Partial Public Class FrmMain
         ' as 18. Every set bit adds its own line below.
         body = "Error = " & CStr(Measure_Fail_No) & mode & vbCrLf
 
-        If (Measure_Fail_No And &H1) Then
+        If (Measure_Fail_No And ErrorNo01_ConnectionFail) Then
             body = body + "ErroNo01:Communication error." + vbNewLine
         End If
 
-        If (Measure_Fail_No And &H2) Then
+        If (Measure_Fail_No And ErrorNo02_DetectCommunicationUSB) Then
             body = body + "ErrorNo02:Can't detect the communication USB." + vbNewLine
         End If
 
-        If (Measure_Fail_No And &H4) Then
+        If (Measure_Fail_No And ErrorNo03_MeasureStartError) Then
             body = body + "ErrorNo03:Mesurement Can't be started due to error." + vbNewLine
         End If
 
-        If (Measure_Fail_No And &H8) Then
+        If (Measure_Fail_No And ErrorNo04_LmtOverThrustCommand) Then
             body = body + "ErrorNo04:Motor Current command has exceeded the limit. Can't start." + vbNewLine + _
             "Please lower the current command." + vbNewLine
         End If
@@ -526,13 +526,13 @@ Partial Public Class FrmMain
 
         If success = False Then
             ' A failed poll is tolerated while poling_count is 0 to 3, so the fifth failure in one
-            ' state sets bit &H2 (ErrorNo02). Successful polls do not reset the count; only a
+            ' state sets ErrorNo02. Successful polls do not reset the count; only a
             ' state change or Measure_Fail does.
             If poling_count <= 3 Then
                 poling_count += 1
                 Exit Function
             End If
-            Measure_Fail_No = Measure_Fail_No Or &H2
+            Measure_Fail_No = Measure_Fail_No Or ErrorNo02_DetectCommunicationUSB
 
             Exit Function
         End If
