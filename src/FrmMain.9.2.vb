@@ -16,8 +16,8 @@ Partial Public Class FrmMain
         Try
             ' The file is written as Shift_JIS (code page 932), the same page used to decode
             ' Amp_ModelCode below.
-            Dim utf8Enc As Encoding = Encoding.GetEncoding("Shift_JIS")
-            dataOut = New System.IO.StreamWriter(SaveFilePath, False, utf8Enc)
+            Dim shiftJisEnc As Encoding = Encoding.GetEncoding("Shift_JIS")
+            dataOut = New System.IO.StreamWriter(SaveFilePath, False, shiftJisEnc)
             dataOut.Write("MotorAutoSetUp  " + String.Format("Version {0}", My.Application.Info.Version.ToString) + ",")      'AutoSetupのバージョン
             dataOut.Write(Encoding.GetEncoding(932).GetString(Amp_ModelCode) + ",")       ' CSV用
             ' Each element is written as a decimal number with no separator, so elements 1, 2 and
