@@ -91,7 +91,7 @@ Public Class FrmAxis
             FrmMain.Usb.Disconnection()
             Exit Sub
         End If
-        If FrmMain.Usb.DriverAccess(&H30010, AxisNo, df_write, return_values) = False Then
+        If FrmMain.Usb.DriverAccess(CmdA5.NOP_CPU1_READ, AxisNo, df_write, return_values) = False Then
             MsgBox("Communication error.", MsgBoxStyle.Critical)
             Close()
             Exit Sub

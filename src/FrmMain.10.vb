@@ -29,7 +29,7 @@ Partial Public Class FrmMain
         param_data.Add(&H9)
         param_data.Add(&H6)
         'ADSの指令を行う時は、軸番号に"0xFF"以外が必要。
-        result = Usb.DriverAccess(&H50207, Axis, param_data, rcv_buf)
+        result = Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_READ, Axis, param_data, rcv_buf)
         If result = False Then                          '実行成否
             Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
@@ -48,7 +48,7 @@ Partial Public Class FrmMain
         param_data.Add(&H9)
         param_data.Add(&H7)
         'ADSの指令を行う時は、軸番号に"0xFF"以外が必要。
-        result = Usb.DriverAccess(&H50207, Axis, param_data, rcv_buf)
+        result = Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_READ, Axis, param_data, rcv_buf)
         If result = False Then                          '実行成否
             Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
@@ -82,7 +82,7 @@ Partial Public Class FrmMain
             param_data.Add(d3_b)
             param_data.Add(d4_b)
             'ADSの指令を行う時は、軸番号に"0xFF"以外が必要。
-            result = Usb.DriverAccess(&H10617, Axis, param_data, rcv_buf)
+            result = Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_WRITE, Axis, param_data, rcv_buf)
             If result = False Then                          '実行成否
                 Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
                 Exit Function
@@ -107,7 +107,7 @@ Partial Public Class FrmMain
             param_data.Add(d3_b)
             param_data.Add(d4_b)
             'ADSの指令を行う時は、軸番号に"0xFF"以外が必要。
-            result = Usb.DriverAccess(&H10617, Axis, param_data, rcv_buf)
+            result = Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_WRITE, Axis, param_data, rcv_buf)
             If result = False Then                          '実行成否
                 Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
                 Exit Function
@@ -132,7 +132,7 @@ Partial Public Class FrmMain
         param_data.Add(d3_b)
         param_data.Add(d4_b)
         'ADSの指令を行う時は、軸番号に"0xFF"以外が必要。
-        result = Usb.DriverAccess(&H10617, Axis, param_data, rcv_buf)
+        result = Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_WRITE, Axis, param_data, rcv_buf)
         If result = False Then                          '実行成否
             Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
@@ -154,7 +154,7 @@ Partial Public Class FrmMain
         param_data.Add(d3_b)
         param_data.Add(d4_b)
         'ADSの指令を行う時は、軸番号に"0xFF"以外が必要。
-        result = Usb.DriverAccess(&H10617, Axis, param_data, rcv_buf)
+        result = Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_WRITE, Axis, param_data, rcv_buf)
         If result = False Then                          '実行成否
             Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
@@ -178,7 +178,7 @@ Partial Public Class FrmMain
         Call Set_FuncEnable_Sys(True)
         ' DriverAccess returns a Boolean. Stored in a Short it becomes -1 for True and 0 for
         ' False, so 0 marks a failed access.
-        data_tmp = Usb.DriverAccess(&H110E53, Axis, param_data, rcv_buf)
+        data_tmp = Usb.DriverAccess(CmdA5.STA_LINEAR_SETUP, Axis, param_data, rcv_buf)
         Call Set_FuncEnable_Sys(False)
         If data_tmp = 0 Then
             Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
@@ -243,7 +243,7 @@ Partial Public Class FrmMain
                 For i = 1 To 14
                     param_data.Add(&H0)
                 Next
-                result = Usb.DriverAccess(&H110E53, Axis, param_data, rcv_buf)
+                result = Usb.DriverAccess(CmdA5.STA_LINEAR_SETUP, Axis, param_data, rcv_buf)
             Case DetQvoltMode.TWOPHASELOCK
 
                 'SVPARO要求
@@ -303,7 +303,7 @@ Partial Public Class FrmMain
                 param_data.Add(d2_b)
 
                 'ADS
-                result = Usb.DriverAccess(&H110E53, Axis, param_data, rcv_buf)
+                result = Usb.DriverAccess(CmdA5.STA_LINEAR_SETUP, Axis, param_data, rcv_buf)
             Case DetQvoltMode.DETECT
 
                 'SVPARO要求
@@ -330,7 +330,7 @@ Partial Public Class FrmMain
                 param_data.Add(d1_b)
                 param_data.Add(d2_b)
                 'ADS
-                result = Usb.DriverAccess(&H110E53, Axis, param_data, rcv_buf)
+                result = Usb.DriverAccess(CmdA5.STA_LINEAR_SETUP, Axis, param_data, rcv_buf)
         End Select
         Set_FuncEnable_Sys(False)
 
@@ -517,7 +517,7 @@ Partial Public Class FrmMain
         param_data.Add(&H0)
         param_data.Add(&H0)
         param_data.Add(&H0)
-        result = Usb.DriverAccess(&H7903F2, Axis, param_data, rcv_buf)
+        result = Usb.DriverAccess(CmdA5.STA_MONITOR_READ, Axis, param_data, rcv_buf)
         If result = False Then
             Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
@@ -536,7 +536,7 @@ Partial Public Class FrmMain
         param_data.Add(&H9)
         param_data.Add(&H6)
         'ADSの指令を行う時は、軸番号に"0xFF"以外が必要。
-        result = Usb.DriverAccess(&H50207, Axis, param_data, rcv_buf)
+        result = Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_READ, Axis, param_data, rcv_buf)
         If result = False Then                          '実行成否
             Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
@@ -554,7 +554,7 @@ Partial Public Class FrmMain
         param_data.Add(&H9)
         param_data.Add(&HB)
         'ADSの指令を行う時は、軸番号に"0xFF"以外が必要。
-        result = Usb.DriverAccess(&H50207, Axis, param_data, rcv_buf)
+        result = Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_READ, Axis, param_data, rcv_buf)
         If result = False Then                          '実行成否
             Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
@@ -597,7 +597,7 @@ Partial Public Class FrmMain
         rcv_buf.Clear()
         param_data.Add(&H10)
         param_data.Add(&H3)
-        result = Usb.DriverAccess(&H50237, Axis, param_data, rcv_buf)
+        result = Usb.DriverAccess(CmdA5.PAR_SYS_SINGLE_READ, Axis, param_data, rcv_buf)
         If result = False Then
             Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
@@ -628,7 +628,7 @@ Partial Public Class FrmMain
         param_data.Add(d1_b)
         param_data.Add(d2_b)
         'ADS
-        result = Usb.DriverAccess(&H8074A, Axis, param_data, rcv_buf)
+        result = Usb.DriverAccess(CmdA5.APPLYING_WHITE_NOISE, Axis, param_data, rcv_buf)
         If result = False Then
             Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
@@ -650,7 +650,7 @@ Partial Public Class FrmMain
         ' PageCnt runs from 0 to 63 for 4096 samples at 64 per page, so it fits the single byte
         ' sent.
         param_data.Add(PageCnt)
-        Run_FFT = Usb.DriverAccess(&H82015A, Axis, param_data, rcv_buf)
+        Run_FFT = Usb.DriverAccess(CmdA5.TRANSMITTING_FFT_DATA, Axis, param_data, rcv_buf)
     End Function
     ''' <summary>
     ''' Stores one 64-sample page per call and runs ExecFFT once 4096 samples are in.

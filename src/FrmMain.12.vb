@@ -63,7 +63,7 @@ Partial Public Class FrmMain
             WriteDataList.Add(data3)
             WriteDataList.Add(data4)
 
-            If (Usb.DriverAccess(67095, Axis, WriteDataList, ReceiveDataList) = False) Then
+            If (Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_WRITE, Axis, WriteDataList, ReceiveDataList) = False) Then
                 Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
                 Exit Function
             End If
@@ -83,7 +83,7 @@ Partial Public Class FrmMain
             WriteDataList.Add(data3)
             WriteDataList.Add(data4)
 
-            If (Usb.DriverAccess(67095, Axis, WriteDataList, ReceiveDataList) = False) Then
+            If (Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_WRITE, Axis, WriteDataList, ReceiveDataList) = False) Then
                 Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
                 Exit Function
             End If
@@ -108,7 +108,7 @@ Partial Public Class FrmMain
         WriteDataList.Add(data3)
         WriteDataList.Add(data4)
 
-        If (Usb.DriverAccess(67095, Axis, WriteDataList, ReceiveDataList) = False) Then
+        If (Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_WRITE, Axis, WriteDataList, ReceiveDataList) = False) Then
             Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
         End If
@@ -130,7 +130,7 @@ Partial Public Class FrmMain
         WriteDataList.Add(data3)
         WriteDataList.Add(data4)
 
-        If (Usb.DriverAccess(67095, Axis, WriteDataList, ReceiveDataList) = False) Then
+        If (Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_WRITE, Axis, WriteDataList, ReceiveDataList) = False) Then
             Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
         End If
@@ -228,7 +228,7 @@ Partial Public Class FrmMain
         WriteDataList.Add(data3)
         WriteDataList.Add(data4)
 
-        If (Usb.DriverAccess(67143, Axis, WriteDataList, ReceiveDataList) = False) Then
+        If (Usb.DriverAccess(CmdA5.PAR_SYS_SINGLE_WRITE, Axis, WriteDataList, ReceiveDataList) = False) Then
             Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
         End If
@@ -246,7 +246,7 @@ Partial Public Class FrmMain
         WriteDataList.Add(&HFF)
         WriteDataList.Add(&HFF)
 
-        If (Usb.DriverAccess(394618, Axis, WriteDataList, ReceiveDataList) = False) Then
+        If (Usb.DriverAccess(CmdA5.AUT_WAVE_DATA_SET, Axis, WriteDataList, ReceiveDataList) = False) Then
             Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
         End If
@@ -303,7 +303,7 @@ Partial Public Class FrmMain
             WriteDataList.Add(cmd_opt)
         Next loop_cnt
 
-        If (Usb.DriverAccess(1447226, Axis, WriteDataList, ReceiveDataList) = False) Then
+        If (Usb.DriverAccess(CmdA5.AUT_WAVE_2TRG_START, Axis, WriteDataList, ReceiveDataList) = False) Then
             Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Exit Function
         End If
@@ -328,7 +328,7 @@ Partial Public Class FrmMain
         Call Set_FuncEnable_Sys(True)                               '各機能の使用・制限
 
         'アンプの状態を取得する
-        If (Usb.DriverAccess(1117779, Axis, WriteDataList, ReceiveDataList) = False) Then
+        If (Usb.DriverAccess(CmdA5.STA_LINEAR_SETUP, Axis, WriteDataList, ReceiveDataList) = False) Then
             Measure_Fail_No = Measure_Fail_No Or ErrorNo01_DrvAccess
             Call Set_FuncEnable_Sys(False)
             Exit Function
@@ -387,7 +387,7 @@ Partial Public Class FrmMain
                     WriteDataList.Add(0)
                 Next
 
-                Run_StepWave = Usb.DriverAccess(1117779, Axis, WriteDataList, rcv_buf)
+                Run_StepWave = Usb.DriverAccess(CmdA5.STA_LINEAR_SETUP, Axis, WriteDataList, rcv_buf)
 
             Case StepWaveMode.TWOPHASELOCK
                 Dim data2 As Byte
@@ -431,14 +431,14 @@ Partial Public Class FrmMain
                 WriteDataList.Add(data2)                                    '上位データ格納
                 WriteDataList.Add(data3)                                    '下位データ格納
 
-                Run_StepWave = Usb.DriverAccess(1117779, Axis, WriteDataList, rcv_buf)
+                Run_StepWave = Usb.DriverAccess(CmdA5.STA_LINEAR_SETUP, Axis, WriteDataList, rcv_buf)
 
             Case StepWaveMode.WAITWAVEFORM
                 '波形取得
                 WriteDataList.Add(send_block_waveformNo)
                 WriteDataList.Add(channel_flg)
 
-                Run_StepWave = Usb.DriverAccess(8585834, Axis, WriteDataList, rcv_buf)
+                Run_StepWave = Usb.DriverAccess(CmdA5.AUT_WAVE_DATA_READ, Axis, WriteDataList, rcv_buf)
 
         End Select
         Call Set_FuncEnable_Sys(False)                                          '各機能の使用・制限
@@ -600,7 +600,7 @@ Partial Public Class FrmMain
                 WriteDataList.Add(0)                                'データⅢ
                 WriteDataList.Add(0)                                'データⅣ
 
-                If (Usb.DriverAccess(394563, Axis, WriteDataList, ReceiveDataList) = False) Then
+                If (Usb.DriverAccess(CmdA6.STA_GENERAL_COMMAND, Axis, WriteDataList, ReceiveDataList) = False) Then
                     MsgBox("Communication error." & vbCrLf & "Sampling cycle getting failed.", MsgBoxStyle.Critical)
                     Exit Sub
                 End If
@@ -672,7 +672,7 @@ Partial Public Class FrmMain
             write_data.Add(&H2C)
 
             'コマンド送信
-            If (Usb.DriverAccess(328247, Axis, write_data, read_data) = False) Then
+            If (Usb.DriverAccess(CmdA5.PAR_SYS_SINGLE_READ, Axis, write_data, read_data) = False) Then
                 Exit Sub
             End If
 
@@ -715,7 +715,7 @@ Partial Public Class FrmMain
             write_data.Add(data4)
 
             'コマンド送信
-            If (Usb.DriverAccess(67143, Axis, write_data, read_data) = False) Then
+            If (Usb.DriverAccess(CmdA5.PAR_SYS_SINGLE_WRITE, Axis, write_data, read_data) = False) Then
                 Exit Sub
             End If
 

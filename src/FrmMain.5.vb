@@ -176,7 +176,7 @@ Partial Public Class FrmMain
 
         ' The result is that of this memory write request only; a failed parameter send has
         ' already returned False above. The connection is left open for the caller.
-        SendParas_Ini = Usb.DriverAccess(67095, Axis, sendBuf, recvBuf)
+        SendParas_Ini = Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_WRITE, Axis, sendBuf, recvBuf)
     End Function
 
     '******************************************************************************
@@ -214,7 +214,7 @@ Partial Public Class FrmMain
         'ドライブの状態中学問わず固定するパラメータ取得
         sendBuf.Add(9)
         sendBuf.Add(30)
-        If Usb.DriverAccess(328199, Axis, sendBuf, recvBuf) = False Then
+        If Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_READ, Axis, sendBuf, recvBuf) = False Then
             MsgBox("Communication error.", MsgBoxStyle.Critical)
             Exit Function
         Else
@@ -248,7 +248,7 @@ Partial Public Class FrmMain
 
             sendBuf.Add(9)
             sendBuf.Add(48)
-            If Usb.DriverAccess(328199, Axis, sendBuf, recvBuf) = False Then
+            If Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_READ, Axis, sendBuf, recvBuf) = False Then
                 MsgBox("Communication error.", MsgBoxStyle.Critical)
                 Exit Function
             Else
@@ -270,7 +270,7 @@ Partial Public Class FrmMain
 
             sendBuf.Add(9)
             sendBuf.Add(49)
-            If Usb.DriverAccess(328199, Axis, sendBuf, recvBuf) = False Then
+            If Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_READ, Axis, sendBuf, recvBuf) = False Then
                 MsgBox("Communication error.", MsgBoxStyle.Critical)
                 Exit Function
             Else
@@ -432,7 +432,7 @@ Partial Public Class FrmMain
         sendBuf = New List(Of Byte)
         recvBuf = New List(Of Byte)
         '機種名
-        If Not Usb.DriverAccess(852048, Axis, sendBuf, recvBuf) Then
+        If Not Usb.DriverAccess(CmdA5.NOP_AMP_CODE_READ, Axis, sendBuf, recvBuf) Then
             MsgBox("Failed to read DriveProductNo." + vbNewLine + "Please start while it is connected driver.", MsgBoxStyle.Critical)
             COM_Lock(False)
             Usb.Disconnection()
@@ -449,7 +449,7 @@ Partial Public Class FrmMain
         ' second request.
         recvBuf.Clear()
         '製造番号
-        If Not Usb.DriverAccess(327840, Axis, sendBuf, recvBuf) Then
+        If Not Usb.DriverAccess(CmdA5.NOP_AMP_SERIAL_READ, Axis, sendBuf, recvBuf) Then
             MsgBox("Failed to read DriveSerialNo." + vbNewLine + "Please start while it is connected driver.", MsgBoxStyle.Critical)
             COM_Lock(False)
             Usb.Disconnection()

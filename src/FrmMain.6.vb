@@ -333,7 +333,7 @@ Partial Public Class FrmMain
         Dim msgbuf As String
         Dim buf As Byte
         Set_FuncEnable_Sys(True)
-        If Not Usb.DriverAccess(1117779, Axis, send_buf, rcv_buf) = True Then
+        If Not Usb.DriverAccess(CmdA5.STA_LINEAR_SETUP, Axis, send_buf, rcv_buf) = True Then
             Set_FuncEnable_Sys(False)
             Timer_Dir.Enabled = False
             ' A communication failure resets the sequence to NONE instead of ABNORMAL.

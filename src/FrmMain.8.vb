@@ -528,7 +528,7 @@ Partial Public Class FrmMain
             cmd_list.Add(GainParameter_3)
             ' Every failed write leaves the sub at once, so the load flag and the memory save never
             ' follow a partial gain write.
-            If Not Me.Usb.DriverAccess(67095, Axis, cmd_list, ans_list) Then
+            If Not Me.Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_WRITE, Axis, cmd_list, ans_list) Then
                 MsgBox("Communication error." & vbCrLf & "Parameter writing failed.", MsgBoxStyle.Critical)
                 Exit Sub
             End If
@@ -546,7 +546,7 @@ Partial Public Class FrmMain
             cmd_list.Add(GainParameter_1)
             cmd_list.Add(GainParameter_2)
             cmd_list.Add(GainParameter_3)
-            If Not Me.Usb.DriverAccess(67095, Axis, cmd_list, ans_list) Then
+            If Not Me.Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_WRITE, Axis, cmd_list, ans_list) Then
                 MsgBox("Communication error." & vbCrLf & "Parameter writing failed.", MsgBoxStyle.Critical)
                 Exit Sub
             End If
@@ -563,7 +563,7 @@ Partial Public Class FrmMain
             cmd_list.Add(GainParameter_1)
             cmd_list.Add(GainParameter_2)
             cmd_list.Add(GainParameter_3)
-            If Not Me.Usb.DriverAccess(67095, Axis, cmd_list, ans_list) Then
+            If Not Me.Usb.DriverAccess(CmdA5.PAR_USR_SINGLE_WRITE, Axis, cmd_list, ans_list) Then
                 MsgBox("Communication error." & vbCrLf & "Parameter writing failed.", MsgBoxStyle.Critical)
                 Exit Sub
             End If
